@@ -1,0 +1,4 @@
+Partial Class frmTViewer
+    Inherits System.Windows.Forms.Form
+
+End Class

@@ -1,0 +1,5 @@
+Public Class clsRegisterType
+    Public sysid As Integer = 0
+    Public registerType As String = ""
+
+End Class
