@@ -45,7 +45,7 @@ Friend Class frmMain
     End Sub
     Friend Sub SetBackGround()
         Dim objRegistry As New clsRegistry
-        Dim iCurrentColor As enuColorIndex = enuColorIndex.PKIUndefined
+        Dim iCurrentColor As enuColorIndex = enuColorIndex.ColorRandom
         ' Uncheck all of the selections.
         Me.mnuBGColorRandom.Checked = False
         Me.mnuBGColorYellow.Checked = False
@@ -56,7 +56,7 @@ Friend Class frmMain
         Me.mnuBGColorBlue.Checked = False
         Me.mnuBGColorMagenta.Checked = False
         Me.mnuBGColorOrange.Checked = False
-        If genuBackgroundImageIndex = enuColorIndex.PKIUndefined Then
+        If genuBackgroundImageIndex = enuColorIndex.ColorRandom Then
             ' NextDouble is in [0, 1), so this yields an integer from 1 to 8; e.g. 0.95 * 8 = 7.6,
             ' floored to 7, plus 1 gives 8.
             iCurrentColor = CType(CInt(Math.Floor(gRNG.NextDouble * 8)) + 1, enuColorIndex)
@@ -67,28 +67,28 @@ Friend Class frmMain
         Me.BackgroundImageLayout = ImageLayout.Stretch
         ' If no case matches, the previous background image stays and no colour item is checked.
         Select Case iCurrentColor
-            Case enuColorIndex.PKIYellow
+            Case enuColorIndex.ColorYellow
                 Me.BackgroundImage = My.Resources.BackgroundYellow
                 Me.mnuBGColorYellow.Checked = True
-            Case enuColorIndex.PKIGreen
+            Case enuColorIndex.ColorGreen
                 Me.BackgroundImage = My.Resources.BackgroundGreen
                 Me.mnuBGColorGreen.Checked = True
-            Case enuColorIndex.PKIred
+            Case enuColorIndex.ColorRed
                 Me.BackgroundImage = My.Resources.BackgroundRed
                 Me.mnuBGColorRed.Checked = True
-            Case enuColorIndex.PKIViolet
+            Case enuColorIndex.ColorViolet
                 Me.BackgroundImage = My.Resources.BackgroundViolet
                 Me.mnuBGColorViolet.Checked = True
-            Case enuColorIndex.PKICyan
+            Case enuColorIndex.ColorCyan
                 Me.BackgroundImage = My.Resources.BackgroundCyan
                 Me.mnuBGColorCyan.Checked = True
-            Case enuColorIndex.PKIMagenta
+            Case enuColorIndex.ColorMagenta
                 Me.BackgroundImage = My.Resources.BackgroundMagenta
                 Me.mnuBGColorMagenta.Checked = True
-            Case enuColorIndex.PKIOrange
+            Case enuColorIndex.ColorOrange
                 Me.BackgroundImage = My.Resources.BackgroundOrange
                 Me.mnuBGColorOrange.Checked = True
-            Case enuColorIndex.PKIBlue
+            Case enuColorIndex.ColorBlue
                 Me.BackgroundImage = My.Resources.BackgroundBlue
                 Me.mnuBGColorBlue.Checked = True
         End Select
@@ -97,7 +97,7 @@ Friend Class frmMain
         objRegistry.SectionKey = gstrApplicationKey
         objRegistry.ValueKey = "BackgroundColor"
         ' This stores genuBackgroundImageIndex, not iCurrentColor, so a Random choice is saved as
-        ' PKIUndefined and a new colour is drawn on every start.
+        ' ColorRandom and a new colour is drawn on every start.
         objRegistry.KeyIntegerValue = CInt(genuBackgroundImageIndex)
     End Sub
     Private Sub frmMain_FormClosing(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
@@ -243,47 +243,47 @@ Friend Class frmMain
     End Sub
 
     Private Sub mnuBGColorCyan_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorCyan.Click
-        genuBackgroundImageIndex = enuColorIndex.PKICyan
+        genuBackgroundImageIndex = enuColorIndex.ColorCyan
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorGreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorGreen.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIGreen
+        genuBackgroundImageIndex = enuColorIndex.ColorGreen
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorMagenta_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorMagenta.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIMagenta
+        genuBackgroundImageIndex = enuColorIndex.ColorMagenta
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorOrange_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorOrange.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIOrange
+        genuBackgroundImageIndex = enuColorIndex.ColorOrange
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorRandom_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorRandom.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIUndefined
+        genuBackgroundImageIndex = enuColorIndex.ColorRandom
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorRed_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorRed.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIred
+        genuBackgroundImageIndex = enuColorIndex.ColorRed
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorViolet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorViolet.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIViolet
+        genuBackgroundImageIndex = enuColorIndex.ColorViolet
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorYellow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorYellow.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIYellow
+        genuBackgroundImageIndex = enuColorIndex.ColorYellow
         SetBackGround()
     End Sub
 
     Private Sub mnuBGColorBlue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuBGColorBlue.Click
-        genuBackgroundImageIndex = enuColorIndex.PKIBlue
+        genuBackgroundImageIndex = enuColorIndex.ColorBlue
         SetBackGround()
     End Sub
     Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move

@@ -28,7 +28,7 @@ Public Class clsRegistry
             'Connect to the meachine speicified by mstrMachineName
             'If mstrMachineName is empty then the current machine will be used
             mhndlClassKey = Value
-            RegistryKey.OpenRemoteBaseKey(mhndlClassKey, mstrMachineName)
+            If mstrMachineName <> "" Then RegistryKey.OpenRemoteBaseKey(mhndlClassKey, mstrMachineName)
         End Set
     End Property 'ClassKey
 

@@ -15,7 +15,7 @@ Imports System.Reflection
 <Assembly: System.Reflection.AssemblyCompanyAttribute("QualeZo"),  _
  Assembly: System.Reflection.AssemblyConfigurationAttribute("Debug"),  _
  Assembly: System.Reflection.AssemblyFileVersionAttribute("1.0.0.0"),  _
- Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+fc2f596a9fbe9e45428befd74de7652713722552"),  _
+ Assembly: System.Reflection.AssemblyInformationalVersionAttribute("1.0.0+ccf48386302de96d27210b4beb9a00ba2acb0430"),  _
  Assembly: System.Reflection.AssemblyProductAttribute("QualeZo"),  _
  Assembly: System.Reflection.AssemblyTitleAttribute("QualeZo"),  _
  Assembly: System.Reflection.AssemblyVersionAttribute("1.0.0.0")> 
