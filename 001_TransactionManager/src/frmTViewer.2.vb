@@ -535,5 +535,25 @@ Partial Friend Class frmTViewer
         Return tmpList
     End Function
 
+    ''' <summary>
+    ''' Builds the RowFilter from the three criteria sources: any of the chosen transaction criteria,
+    ''' and any of the chosen sales criteria, and every extended criterion. "" when nothing is chosen.
+    ''' </summary>
+    Private Function BuildFilter() As String
+        Dim lstParts As New List(Of String)
+
+        tCriteria = New List(Of String)
+        sCriteria = New List(Of String)
+        eCriteria = New List(Of String)
+        TransFilter()
+        SalesFilter()
+        If Not ExtFilterIsEmpty() Then
+            ExtFilter()
+        End If
+        If tCriteria.Count > 0 Then lstParts.Add("(" & String.Join(" OR ", tCriteria) & ")")
+        If sCriteria.Count > 0 Then lstParts.Add("(" & String.Join(" OR ", sCriteria) & ")")
+        If eCriteria.Count > 0 Then lstParts.Add("(" & String.Join(" AND ", eCriteria) & ")")
+        Return String.Join(" AND ", lstParts)
+    End Function
 
 End Class

@@ -73,6 +73,53 @@ Partial Friend Class frmTViewer
         CopyToClipboard(True, False, True) ' Copy entire grid, including headers (for selected rows)
     End Sub
 
+    ''' <summary>
+    ''' Puts grid text on the clipboard, tab between columns and a line per row, visible columns only:
+    ''' the current cell, the selected rows, or every row, with the column captions first when asked.
+    ''' </summary>
+    Private Sub CopyToClipboard(ByVal withHeaders As Boolean, ByVal rowsOnly As Boolean, ByVal entireGrid As Boolean)
+        Dim sbText As New System.Text.StringBuilder
+        Dim lstCols As New List(Of Integer)
+        Dim lstRows As New List(Of Integer)
+
+        Try
+            If grdTrans.Row < 1 AndAlso Not entireGrid Then
+                Exit Sub
+            End If
+            If rowsOnly OrElse entireGrid Then
+                For c As Integer = 0 To grdTrans.Cols.Count - 1
+                    If grdTrans.Cols(c).Visible Then lstCols.Add(c)
+                Next
+            Else
+                lstCols.Add(grdTrans.Col)
+            End If
+            If entireGrid Then
+                For r As Integer = 1 To grdTrans.Rows.Count - 1
+                    lstRows.Add(r)
+                Next
+            ElseIf rowsOnly Then
+                For Each rw As C1.Win.C1FlexGrid.Row In grdTrans.Rows.Selected
+                    lstRows.Add(rw.Index)
+                Next
+            Else
+                lstRows.Add(grdTrans.Row)
+            End If
+            If withHeaders Then
+                lstRows.Insert(0, 0)
+            End If
+            For Each r As Integer In lstRows
+                For Each c As Integer In lstCols
+                    If c <> lstCols(0) Then sbText.Append(gcstrTab)
+                    sbText.Append(If(r = 0, grdTrans.Cols(c).Caption, Convert.ToString(grdTrans.GetData(r, c))))
+                Next
+                sbText.Append(gcstrCrLf)
+            Next
+            Clipboard.SetText(sbText.ToString)
+        Catch ex As Exception
+            ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+        End Try
+    End Sub
+
 #End Region
 
 #Region "Form Size and move"

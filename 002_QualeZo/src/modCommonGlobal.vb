@@ -983,7 +983,7 @@ Public Module modCommonGlobal
         End Sub
     End Class
 
-    Public Sub ProcessException(exTop As Exception, ObjectName As String, ProcedureName As String, displayError As Boolean, Optional ByVal XMLText As String = "")
+    Public Sub ProcessException(exTop As Exception, ObjectName As String, ProcedureName As String, Optional displayError As Boolean = True, Optional ByVal XMLText As String = "")
         ' This is the default procedure for handling errors that cannot be dealt with where they originate.
         ' It writes the text of the error to a daily exceptions log file and, if requested, displays
         ' the exception details in a modal dialog.
