@@ -32,7 +32,7 @@ Friend Class frmMain
         Me.sbStatusBar.Items("Status").Text = "<N/A>"
         Me.sbStatusBar.Items("SSite").Text = "<N/A>"
         Me.sbStatusBar.Items("IP").Text = "<N/A>"
-        Me.sbStatusBar.Items("CopyRight").Text = My.Application.Info.Copyright
+        Me.sbStatusBar.Items("Copyright").Text = My.Application.Info.Copyright
         Me.sbStatusBar.Refresh()
 
         tmrSplash.Interval = 100

@@ -931,7 +931,7 @@ Partial Class frmTViewer
         Me.Tlog.AutoToolTip = True
         Me.Tlog.BorderSides = System.Windows.Forms.ToolStripStatusLabelBorderSides.All
         Me.Tlog.BorderStyle = System.Windows.Forms.Border3DStyle.SunkenOuter
-        Me.Tlog.Name = "Tlog"
+        Me.Tlog.Name = "TLog"
         Me.Tlog.Size = New System.Drawing.Size(1143, 19)
         Me.Tlog.Spring = True
         Me.Tlog.TextAlign = System.Drawing.ContentAlignment.MiddleLeft

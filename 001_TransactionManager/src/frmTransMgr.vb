@@ -497,8 +497,6 @@ Friend Class frmTransMgr
 
             gfrmProgress.StopDisplay(1)
 
-            ' ToolStripItemCollection looks up keys case-insensitively, so "TLog" finds the item
-            ' named "Tlog".
             sbStatusBar.Items.Item("TLog").Text = "Site TLog : Period-" & myPeriod.Trim & " Shift-" & myfile.Trim
         Catch exp As ApplicationException
             If exp.Message.ToLower = "no data" Then
