@@ -199,7 +199,7 @@ Partial Class frmBELTERIXMsgBox
         'frmBELTERIXMsgBox
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 14.0!)
-        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.White
         Me.BackgroundImage = My.Resources.Resources.InfoBackground
         Me.CancelButton = Me.cmdCancel

@@ -269,7 +269,7 @@ Public Module modCommonGlobal
                 If strPath.Contains(Environment.GetFolderPath(SpecialFolder.MyDocuments)) Then
                     NewPath = strPath.Replace(Environment.GetFolderPath(SpecialFolder.MyDocuments), Environment.GetFolderPath(SpecialFolder.CommonDocuments))
                 Else
-                    NewPath = Environment.GetFolderPath(SpecialFolder.CommonDocuments) & "Ixdara\" & Family & "\" & gstrApplicationName & "\"
+                    NewPath = Environment.GetFolderPath(SpecialFolder.CommonDocuments) & "\Ixdara\" & Family & "\" & gstrApplicationName & "\"
                 End If
                 gblnSharedData = True
             Else
@@ -284,10 +284,11 @@ Public Module modCommonGlobal
 
                 End If
 
-                If strPath.Contains(Environment.GetFolderPath(SpecialFolder.CommonDocuments)) Then
+                ' Mono has no Public Documents folder: "" is in every path and Replace rejects it.
+                If Environment.GetFolderPath(SpecialFolder.CommonDocuments) <> "" AndAlso strPath.Contains(Environment.GetFolderPath(SpecialFolder.CommonDocuments)) Then
                     NewPath = strPath.Replace(Environment.GetFolderPath(SpecialFolder.CommonDocuments), Environment.GetFolderPath(SpecialFolder.MyDocuments))
                 Else
-                    NewPath = Environment.GetFolderPath(SpecialFolder.MyDocuments) & "Ixdara\" & Family & "\" & gstrApplicationName & "\"
+                    NewPath = Environment.GetFolderPath(SpecialFolder.MyDocuments) & "\Ixdara\" & Family & "\" & gstrApplicationName & "\"
                 End If
                 gblnSharedData = False
             End If

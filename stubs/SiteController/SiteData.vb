@@ -86,13 +86,15 @@ Public Class SiteData
         Dim query As String = request.Query
         Dim payload As String = request.Body
         If query = "" AndAlso payload <> "" AndAlso Not payload.TrimStart().StartsWith("<", StringComparison.Ordinal) Then
-            Dim cut As Integer = payload.IndexOf(vbCrLf & vbCrLf, StringComparison.Ordinal)
+            ' The blank line is the client's Environment.NewLine twice: CRLF CRLF on Windows, LF LF under Mono on Linux.
+            Dim gap As String = If(payload.Contains(vbCrLf & vbCrLf), vbCrLf & vbCrLf, vbLf & vbLf)
+            Dim cut As Integer = payload.IndexOf(gap, StringComparison.Ordinal)
             If cut < 0 Then
                 query = payload.Trim()
                 payload = ""
             Else
                 query = payload.Substring(0, cut)
-                payload = payload.Substring(cut + 4)
+                payload = payload.Substring(cut + gap.Length)
             End If
         End If
         payload = payload.Trim()
@@ -524,13 +526,20 @@ Public Class SiteData
         Dim total As Integer
         SyncLock mLock
             Dim stored As XDocument = LoadPLUs()
+            ' Indexed by key: the client posts up to 10,000 PLUs at a time.
+            Dim byKey As New Dictionary(Of String, XElement)(StringComparer.Ordinal)
+            For Each e As XElement In stored.Root.Elements()
+                Dim storedKey As String = PLUKey(e)
+                If storedKey IsNot Nothing AndAlso Not byKey.ContainsKey(storedKey) Then byKey(storedKey) = e
+            Next
             For Each plu As XElement In incoming
                 Dim key As String = PLUKey(plu)
                 If key Is Nothing Then Throw New SiteFault("Client", "bad PLU", "Every PLU needs a upc element.")
                 Dim copy As New XElement(plu)
                 copy.Name = GetXmlNamespace(domain) + "PLU"
-                Dim existing As XElement = stored.Root.Elements().FirstOrDefault(Function(e) PLUKey(e) = key)
-                If existing Is Nothing Then stored.Root.Add(copy) Else existing.ReplaceWith(copy)
+                Dim existing As XElement = Nothing
+                If byKey.TryGetValue(key, existing) Then existing.ReplaceWith(copy) Else stored.Root.Add(copy)
+                byKey(key) = copy
             Next
             stored.Root.@lastUpdated = DateTime.Now.ToString("yyyy-MM-ddTHH:mm:ss", CultureInfo.InvariantCulture)
             stored.Root.@lastBatchCount = incoming.Count.ToString()
