@@ -13,6 +13,9 @@ Public Module App
     Public ReadOnly SiteAddress As String = "localhost:" & Port
     Public ReadOnly Home As String = Environment.GetEnvironmentVariable("HOME")
     Private mServer As Process
+    ''' <summary>The main window's status and whether Log On was open, as the start left them.</summary>
+    Public StartStatus As String = ""
+    Public StartedWithLogOn As Boolean = False
 
     ''' <summary>
     ''' Starts the stand-in and the program (Main with "/DEBUG"), once; leaves the Log On dialog
@@ -26,7 +29,8 @@ Public Module App
                 If Directory.Exists(Path.Combine(Home, strEntry)) Then Directory.Delete(Path.Combine(Home, strEntry), True)
             Next
             StartProgram("/DEBUG")
-            WaitForForm(Of frmLogin)()
+            StartedWithLogOn = WaitForForm(Of frmLogin)() IsNot Nothing
+            StartStatus = Invoke(Function() gfrmMain.sbStatusBar.Items("Status").Text)
         End SyncLock
     End Sub
 

@@ -11,8 +11,8 @@ Public Class StartTests
 
         App.Start()
         Assert.True(Invoke(Function() gfrmMain.Visible AndAlso gfrmMain.BackgroundImage IsNot Nothing))
-        Assert.NotNull(WaitForForm(Of frmLogin)())
-        Assert.Equal("<N/A>", Invoke(Function() gfrmMain.sbStatusBar.Items("Status").Text))
+        Assert.True(App.StartedWithLogOn)
+        Assert.Equal("<N/A>", App.StartStatus)
         Assert.True(gblnDebugMode)
         Assert.True(File.Exists(gstrTraceFileName))
         For Each strFolder As String In {gstrUserDataPath, gstrTLogDataPath, gstrImagesPath, gstrErrorLogPath, gstrDebugFilesPath}
