@@ -202,6 +202,7 @@ Friend Class frmMain
                     End If
                     Me.mnuArcAll.Enabled = gblnLoggedIn
                     Me.mnuArcNew.Enabled = gblnLoggedIn
+                    Me.mnuAbout.Enabled = gblnLoggedIn
                 End If
             End If
             If Not gblnLoggedIn Then

@@ -294,7 +294,7 @@ Public Class frmLogin
                                     gHttpConn.SetParam("cmd", "ufunctionlist")
                                     If gHttpConn.GetData(100000) Then
                                         'set credential with UFunctionList output
-                                        gCredential = gHttpConn.Dom
+                                        gCredential.LoadXml(gHttpConn.getResponseXML())
 
                                         'Create the namespace manager
                                         gNSMgrCredential = SetNamespace(gCredential)
