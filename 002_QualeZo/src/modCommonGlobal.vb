@@ -125,9 +125,9 @@ Public Module modCommonGlobal
 
     ' Line ending definitions
 
-    Public ReadOnly gcstrCrLf As String = vbCrLf
+    Public ReadOnly gcstrCrLf As String = Environment.NewLine
     Public ReadOnly gcstrLf As String = Char.ConvertFromUtf32(10).ToString
-    Public ReadOnly gcstr2CrLf As String = vbCrLf & vbCrLf
+    Public ReadOnly gcstr2CrLf As String = Environment.NewLine & Environment.NewLine
     Public ReadOnly gcstrTab As String = Char.ConvertFromUtf32(9).ToString
 
 

@@ -201,7 +201,7 @@ Public Class SessionTests
             Assert.Null(ex)
         Else
             Dim fex As FaultException = Assert.IsType(Of FaultException)(ex)
-            Assert.Equal(strExpected, String.Join("|", fex.FaultCode, fex.FaultString, fex.Message.Replace(vbCrLf, "~"), fex.OtherInfo))
+            Assert.Equal(strExpected, String.Join("|", fex.FaultCode, fex.FaultString, fex.Message.Replace(gcstrCrLf, "~"), fex.OtherInfo))
         End If
     End Sub
 
