@@ -28,6 +28,9 @@ Partial Friend Class frmTViewer
             Call ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True, "")
         End Try
     End Sub
+    Friend Sub cmnuQuickFilterNoFilter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmnuQuickFilterNoFilter.Click
+        Call ClearFilter()
+    End Sub
     Private Sub ApplyFilter(ByVal FilterValue As String)
         dtTransData.DefaultView.RowFilter = FilterValue
         mnuViewApplyFilter.Checked = True
@@ -88,6 +91,8 @@ Partial Friend Class frmTViewer
 
             'Load the DataTable from the XML
             dtTransData = AsyncLoadXML("rsMain.xsl", mstrXML, "")
+            ' ViewXML and ViewDetail find each row's trans in this document by its domposition.
+            mMainInputXMLDoc.LoadXml(mstrXML)
 
             'Update ProgressBar
             gfrmProgress.BarProgress += 10
@@ -190,6 +195,8 @@ Partial Friend Class frmTViewer
     Private Sub PopulateTransactionCriteria()
         Try
             rsTrans = AsyncLoadXML("rsTransCrit.xsl", "", "tviewConfig.xml")
+            ' The sales and extended criteria and the grid's columns are read from the same file.
+            mstrTransCritXML = IO.File.ReadAllText(gstrStartupPath & "xslt\tviewConfig.xml")
             ' Guards both Nothing and an empty table before binding.
             If Not rsTrans Is Nothing AndAlso rsTrans.Rows.Count > 0 Then
                 lstTrans.DataSource = rsTrans

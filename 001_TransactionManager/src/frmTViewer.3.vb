@@ -12,7 +12,7 @@ Partial Friend Class frmTViewer
         ViewGrid()
     End Sub
 
-    Private Sub mnuViewApplyFilter_Click(sender As Object, e As EventArgs) Handles mnuViewApplyFilter.Click
+    Private Sub mnuViewApplyFilter_Click(sender As Object, e As EventArgs) Handles mnuViewApplyFilter.Click, tcmdFilter.Click
         Dim strFilter As String = ""
 
         ' A checked item means a filter is already in effect, so this click removes it instead of

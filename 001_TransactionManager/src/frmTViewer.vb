@@ -50,6 +50,7 @@ Partial Friend Class frmTViewer
 
 
       mPageSettings = New Drawing.Printing.PageSettings
+      mPrintDoc = New Drawing.Printing.PrintDocument
 
       'Load the current period data
 
@@ -174,6 +175,27 @@ Partial Friend Class frmTViewer
 
 #End Region
 
+#Region " Form_FormClosed "
+
+  Private Sub frmTViewer_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+    ' Clears the global reference to this form.
+    gfrmTViewer = Nothing
+  End Sub
+
+#End Region
+
+#Region " Form_KeyUp "
+
+  Private Sub frmTViewer_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    ' F3 is the context menu's Find Next. F9 (Apply Filter) and the other keys are the menu items'
+    ' shortcut keys, so they are not handled again here.
+    If eventArgs.KeyCode = Keys.F3 Then
+      SearchForString()
+    End If
+  End Sub
+
+#End Region
+
 #End Region
 
 #Region " Menu Events "
@@ -190,11 +212,11 @@ Partial Friend Class frmTViewer
     Me.Close()
   End Sub
 
-  Friend Sub mnuEditFind_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFind.Click
+  Friend Sub mnuEditFind_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFind.Click, tcmdSearch.Click, cmnuFindThisItem.Click
     FindIt()
   End Sub
 
-  Friend Sub mnuEditFindNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFindNext.Click
+  Friend Sub mnuEditFindNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFindNext.Click, tcmdFind.Click, cmnuFindNextItem.Click
     SearchForString()
   End Sub
 
@@ -219,9 +241,64 @@ Partial Friend Class frmTViewer
     ViewXML()
   End Sub
 
+  Friend Sub mnuViewDetail_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewDetail.Click, tcmdViewDetail.Click, cmnuViewDetail.Click, grdTrans.DoubleClick
+    ViewDetail()
+  End Sub
+
+  Friend Sub mnuFileLocalTLogOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileLocalTLogOpen.Click, tcmdOpenLocalTLog.Click
+    Dim bytData() As Byte = Nothing
+
+    Try
+      dlgOpenFile.FileName = ""
+      dlgOpenFile.InitialDirectory = gstrSiteLogsPath
+      If dlgOpenFile.ShowDialog() = DialogResult.OK Then
+        bytData = File.ReadAllBytes(dlgOpenFile.FileName)
+        ' Only the extension decides whether the data is decompressed.
+        If dlgOpenFile.FileName.ToUpper.EndsWith(".GZ") Then
+          bytData = DeCompressData(bytData)
+        End If
+        mstrXML = System.Text.Encoding.UTF8.GetString(bytData)
+        LoadTLog("Local TLog: " & dlgOpenFile.FileName)
+      End If
+    Catch ex As Exception
+      ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+    End Try
+  End Sub
+
+  Friend Sub mnuFileSiteTLogOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileSiteTLogOpen.Click, tcmdOpenSappTLog.Click
+    Dim dlgTransOpen As New frmOpenSapp
+
+    Try
+      ' frmOpenSapp loads the chosen period through this form's LoadPeriodInfo.
+      dlgTransOpen.ShowDialog(Me)
+      dlgTransOpen.Dispose()
+    Catch ex As Exception
+      ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+    End Try
+  End Sub
+
 #End Region
 
 #Region " Printing "
+
+  Private Sub mnuFilePrintNoPreview_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFilePrintNoPreview.Click, cmnuPrintNoPreview.Click, tcmdPrintList.Click
+    Try
+      stringToPrint = txtXML.Text
+      mPrintDoc.Print()
+    Catch ex As Exception
+      ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+    End Try
+  End Sub
+
+  Private Sub mnuFilePrintWithPreview_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFilePrintWithPreview.Click, cmnuPrintPreview.Click, tcmdPrintPreview2.Click
+    Try
+      stringToPrint = txtXML.Text
+      ppDialog.Document = mPrintDoc
+      ppDialog.ShowDialog()
+    Catch ex As Exception
+      ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
+    End Try
+  End Sub
 
   Private Sub mPrintDoc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles mPrintDoc.PrintPage
     Dim charactersOnPage As Integer = 0
@@ -247,8 +324,8 @@ Partial Friend Class frmTViewer
 
   Public Sub LoadPeriodInfo(ByVal myfile As String, ByVal myPeriod As String)
     Try
-      ' Only ApplicationException is caught here; any other error reaches the caller. This only
-      ' refreshes mstrXML and does not rebuild the grid.
+      ' Only ApplicationException is caught here; any other error reaches the caller. The grid
+      ' and the criteria are rebuilt from the new mstrXML as Load does.
       If Not mblnIsInitializing Then
         mstrPeriod = myPeriod.Trim
         mstrFileInfo = myfile.Trim
@@ -257,11 +334,39 @@ Partial Friend Class frmTViewer
         Else
           mstrXML = modGlobal.ServerConnect("vperiodreptz", myfile, myPeriod)
         End If
+        If Not String.IsNullOrEmpty(mstrXML) Then
+          LoadTLog("Site TLog : Period-" & mstrPeriod & " Shift-" & mstrFileInfo)
+        End If
       End If
     Catch ex As ApplicationException
       If ex.Message.ToLower.Contains("cannot access controller") Then
         gfrmMain.mnuLogOut.PerformClick()
       End If
+    End Try
+  End Sub
+
+#End Region
+
+#Region " LoadTLog "
+
+  ''' <summary>
+  ''' Rebuilds the transactions grid and the extended criteria from mstrXML as Load does, and shows
+  ''' the counts and the TLog's name in the status bar.
+  ''' </summary>
+  Private Sub LoadTLog(ByVal strTLogName As String)
+    InitProgressForm("Processing - Loading TLog - Please Wait...", "Please wait while TLog File is loading.  Thanks...")
+    Try
+      dtTransData = Nothing
+      Call PopulateTransactionsGrid()
+      Call PopulateExtendedCriteria()
+      If dtTransData IsNot Nothing Then
+        sbStatusBar.Items("Trans").Text = dtTransData.Rows.Count.ToString("#,##0")
+      End If
+      sbStatusBar.Items("Filter").Text = (Me.grdTrans.Rows.Count - 1).ToString("#,##0")
+      sbStatusBar.Items("TLog").Text = strTLogName
+    Finally
+      gfrmProgress.Dispose()
+      gfrmProgress = Nothing
     End Try
   End Sub
 
