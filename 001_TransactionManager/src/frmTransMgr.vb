@@ -478,7 +478,8 @@ Friend Class frmTransMgr
             gHttpConn.Cookie = gstrCookie
 
             If gHttpConn.GetData(100000) Then
-                mTransDoc = gHttpConn.Dom
+                ' A copy: the connection reloads its Dom on every later request (archive, viewer).
+                mTransDoc = CType(gHttpConn.Dom.Clone, System.Xml.XmlDocument)
                 ' SetNamespace runs before SelectNodes on the server document.
                 SetNamespace(mTransDoc)
                 mTransNodeList = mTransDoc.DocumentElement.SelectNodes("*")
@@ -536,6 +537,10 @@ Friend Class frmTransMgr
 
 		Try
 			Me.Cursor = Cursors.WaitCursor
+			' An archive or a closed window clears gfrmProgress, which Cancel and Finally use.
+			If gfrmProgress Is Nothing Then
+				gfrmProgress = New frmProgress
+			End If
 			dlgOpenFile.FileName = ""
             dlgOpenFile.InitialDirectory = gstrSiteLogsPath
 			If dlgOpenFile.ShowDialog() = Windows.Forms.DialogResult.Cancel Then
