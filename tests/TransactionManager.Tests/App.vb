@@ -31,6 +31,12 @@ Public Module App
             StartProgram("/DEBUG")
             StartedWithLogOn = WaitForForm(Of frmLogin)() IsNot Nothing
             StartStatus = Invoke(Function() gfrmMain.sbStatusBar.Items("Status").Text)
+            ' Under the test host Application.StartupPath is the host's folder: the program's own
+            ' folder, with its xslt sheets and its PDF, is this test's output folder.
+            Invoke(Sub()
+                       gstrStartupPath = Path.GetDirectoryName(GetType(App).Assembly.Location) & "\"
+                       gstrXSLTPath = gstrStartupPath & "xslt\"
+                   End Sub)
         End SyncLock
     End Sub
 

@@ -129,14 +129,13 @@ Public Class SessionTests
     Public Sub DocumentationOpensThePdfBesideTheProgram()
         App.Start()
         Dim strStartup As String = gstrStartupPath
-        ' In-process the program folder is the test host's, which has no PDF.
+        ' No PDF reader here: the code's own catch names the file type it could not open.
         Post(Sub() gfrmMain.mnuHelpDoc.PerformClick())
-        Assert.Contains("could not be found", AnswerMessage())
+        Assert.Contains("PDF files", AnswerMessage())
         Try
-            gstrStartupPath = Path.GetDirectoryName(GetType(frmMain).Assembly.Location) & "\"
+            gstrStartupPath = App.Home & "\"
             Post(Sub() gfrmMain.mnuHelpDoc.PerformClick())
-            ' No PDF reader here: the code's own catch names the file type it could not open.
-            Assert.Contains("PDF files", AnswerMessage())
+            Assert.Contains("could not be found", AnswerMessage())
         Finally
             gstrStartupPath = strStartup
         End Try

@@ -9,23 +9,17 @@ Imports QualeZo
 ''' </summary>
 Public Class TViewerTests
 
-    Private Shared mstrStartupPath As String
-
     ''' <summary>
-    ''' Opens the viewer from the Tools menu, its xslt folder being the test's output folder
-    ''' (the program folder is the test host's) until CloseViewer.
+    ''' Opens the viewer from the Tools menu and waits for its grid to fill.
     ''' </summary>
     Private Shared Function OpenViewer() As frmTViewer
         App.LogOn()
-        mstrStartupPath = gstrStartupPath
-        gstrStartupPath = Path.GetDirectoryName(GetType(TViewerTests).Assembly.Location) & "/"
         Post(Sub() gfrmMain.mnuTViewer.PerformClick())
         Return WaitFor(Function() If(gfrmTViewer IsNot Nothing AndAlso gfrmTViewer.Visible AndAlso gfrmTViewer.grdTrans.Rows.Count > 1 AndAlso gfrmProgress Is Nothing, gfrmTViewer, Nothing), "viewer")
     End Function
 
     Private Shared Sub CloseViewer(ByVal f As frmTViewer)
         Invoke(Sub() f.Close())
-        gstrStartupPath = mstrStartupPath
     End Sub
 
     Private Shared Function Filter(ByVal f As frmTViewer) As String
@@ -248,13 +242,9 @@ Public Class TViewerTests
     <Fact>
     Public Sub ViewDetailOnDoubleClickWritesTheHtmlAndTheSignatureImage()
         Dim f As frmTViewer = OpenViewer()
-        Dim strSheet As String = gstrStartupPath & "xslt/detail.xsl"
-        Dim blnOwnSheet As Boolean = Not File.Exists(strSheet)
         Dim dtStart As DateTime = DateTime.Now.AddSeconds(-1)
         Dim strImage As String = gstrImagesPath.Replace("\", "/") & "sig-1-10204.png"
         Try
-            ' detail.xsl comes with the Transaction Manager's detail view: a plain one while it is missing
-            If blnOwnSheet Then File.WriteAllText(strSheet, "<xsl:stylesheet version='1.0' xmlns:xsl='http://www.w3.org/1999/XSL/Transform'><xsl:template match='/'><p><xsl:value-of select='//trSeq'/></p></xsl:template></xsl:stylesheet>")
             File.Delete(strImage)
             Invoke(Sub() f.grdTrans.Select(2, 0))
             ' A double-click on the grid (the stand-in raises the grid's DoubleClick from its view's)
@@ -265,7 +255,6 @@ Public Class TViewerTests
             Assert.Contains("10204", File.ReadAllText(strHtml))
             Assert.True(File.Exists(strImage))
         Finally
-            If blnOwnSheet Then File.Delete(strSheet)
             CloseViewer(f)
         End Try
     End Sub

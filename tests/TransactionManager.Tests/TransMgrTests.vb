@@ -18,21 +18,9 @@ Public Class TransMgrTests
         Return doc
     End Function
 
-    ''' <summary>
-    ''' Under the test host, Application.StartupPath is the host's folder: the program's own folder
-    ''' (with its xslt sheets) is this test's output folder.
-    ''' </summary>
-    Friend Shared Sub UseProgramFolder()
-        Invoke(Sub()
-                   gstrStartupPath = Path.GetDirectoryName(GetType(TransMgrTests).Assembly.Location) & "/"
-                   gstrXSLTPath = gstrStartupPath & "xslt\"
-               End Sub)
-    End Sub
-
     ''' <summary>Opens the window from the main Tools menu and waits for its grid to fill.</summary>
     Friend Shared Function OpenTransMgr() As frmTransMgr
         App.LogOn()
-        UseProgramFolder()
         Post(Sub() gfrmMain.mnuTmanager.PerformClick())
         Return WaitFor(Function() If(gfrmTransMgr IsNot Nothing AndAlso gfrmTransMgr.Visible AndAlso gfrmTransMgr.grdTrans.Rows.Count > 1 AndAlso (gfrmProgress Is Nothing OrElse Not gfrmProgress.Visible), gfrmTransMgr, Nothing), "frmTransMgr with its TLog")
     End Function
@@ -112,7 +100,6 @@ Public Class TransMgrTests
     Public Sub DetailSheetShowsOtherElementsAndSignatureImages()
         Dim root As XmlElement = TLogData("1.current.xml").DocumentElement
         App.Start()
-        UseProgramFolder()
         Dim strHtml As String = Invoke(Function() FormatDetailXML("detail.xsl", root.SelectSingleNode("trans[@type='network sale']").OuterXml))
         Assert.Contains("<img src=""" & gstrUserDataPath.Remove(gstrUserDataPath.Length - 1, 1).Replace(" ", "%20") & "/images/sig-1-10204.png""", strHtml)
         strHtml = Invoke(Function() FormatDetailXML("detail.xsl", root.SelectSingleNode("openCashier").OuterXml))
