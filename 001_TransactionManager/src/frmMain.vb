@@ -289,8 +289,8 @@ Friend Class frmMain
     End Sub
     Private Sub frmMain_Move(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Move
         ' Move fires repeatedly while the window is dragged, so the position is saved on every
-        ' move.
-        SaveFormPosition(Me, False)
+        ' move; not while the start (Load) has yet to restore the saved one.
+        If Not gblnIsInitializing Then SaveFormPosition(Me, False)
     End Sub
 
     Private Sub frmMain_ResizeEnd(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.ResizeEnd

@@ -310,7 +310,8 @@ Friend Class frmOptions
             End If
             ' This mirrors the shared branch with the folders swapped. A path outside Public
             ' Documents falls back to the default under My Documents.
-            If mstrNewUserPath.Contains(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments)) Then
+            ' Mono has no Public Documents folder: "" is in every path and Replace rejects it.
+            If Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) <> "" AndAlso mstrNewUserPath.Contains(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments)) Then
                 mstrNewUserPath = mstrNewUserPath.Replace(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
             Else
                 mstrNewUserPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Ixdara\" & "Site Management Tools\" & gstrApplicationName & "\"
@@ -320,7 +321,7 @@ Friend Class frmOptions
             If String.IsNullOrEmpty(mstrNewTLogPath) Then
                 mstrNewTLogPath = txtTlogDirName.Text
             End If
-            If mstrNewTLogPath.Contains(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments)) Then
+            If Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) <> "" AndAlso mstrNewTLogPath.Contains(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments)) Then
                 mstrNewTLogPath = mstrNewTLogPath.Replace(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
             Else
                 mstrNewTLogPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Ixdara\" & "Site Management Tools\" & gstrApplicationName & "\"

@@ -114,7 +114,8 @@ Partial Friend Class frmTViewer
                 Next
                 sbText.Append(gcstrCrLf)
             Next
-            Clipboard.SetText(sbText.ToString)
+            ' Nothing to copy leaves the clipboard as it is.
+            If sbText.Length > 0 Then Clipboard.SetText(sbText.ToString)
         Catch ex As Exception
             ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name)
         End Try

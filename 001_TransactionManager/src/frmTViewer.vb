@@ -434,9 +434,10 @@ Partial Friend Class frmTViewer
         ' Display message to user
         If i > mintEndRow Then
           If DisplayMessage("   Search Text Not Found" & gcstrCrLf & "   Start from Beginning?", "Search Results", MessageBoxButtons.YesNo, MessageBoxIcon.Question, Nothing) = Windows.Forms.DialogResult.Yes Then
-            ' The wrap searches from row 1 up to where this pass started. For example, a search
-            ' from row 40 of 100 that misses checks 40..100 first, then 1..40.
-            mintEndRow = mintStartRow
+            ' The wrap searches from row 1 up to where this pass started, the last data row at
+            ' most. For example, a search from row 40 of 100 that misses checks 40..100 first,
+            ' then 1..40; after a hit on the last row it checks 1..100.
+            mintEndRow = Math.Min(mintStartRow, grdTrans.Rows.Count - 1)
             mintStartRow = 1
           Else
             Me.grdTrans.Select(mintStartRow, 0)

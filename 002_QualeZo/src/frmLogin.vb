@@ -330,6 +330,7 @@ Public Class frmLogin
             'clear the password edit field
             txtPassword.Clear()
             PasswordLeave()
+            changePassword.Dispose()
         End Try
     End Sub
 

@@ -1157,10 +1157,10 @@ Public Module modCommonGlobal
                         If lnPOS <> "" Then
                             .lblLinePOS.Text = lnPOS
                             .lblLinePOS.Visible = True
-                            .lbllblInnerException.Visible = True
+                            .lbllblLinePOS.Visible = True
                         Else
                             .lblLinePOS.Visible = False
-                            .lbllblInnerException.Visible = False
+                            .lbllblLinePOS.Visible = False
                         End If
                         If XMLText = "" Then
                             .txtMessage.Text = OtherInfo

@@ -67,6 +67,8 @@ Module Program
 
         ' 33: unsent local data for vrefinteg is offered for upload (Yes) before it is fetched.
         IO.File.WriteAllText(gstrUserDataPath & "urefinteg" & MakeCorrectFileName(gstrHostAddress) & ".xml", "<refinteg><registers/></refinteg>")
+        ' Still running when the first box was answered early: stopped so the two seconds start again.
+        mtmrAnswer.Stop()
         mtmrAnswer.Start()
         Console.WriteLine("RetrieveXML vrefinteg: " & RetrieveXML("vrefinteg").Length & " characters, unsent file left: " &
                           IO.File.Exists(gstrUserDataPath & "urefinteg" & MakeCorrectFileName(gstrHostAddress) & ".xml"))

@@ -212,13 +212,16 @@ Namespace C1.Win.C1FlexGrid
         End Function
 
         ' Returns False when the value could not be converted to the column's DataType
-        ' (an unbound cell then keeps the value as given).
+        ' (an unbound cell then keeps the value as given). A cell open in its editor shows the
+        ' value set, so leaving it does not store the old one again.
         Public Function SetData(row As Integer, col As Integer, value As Object) As Boolean
-            Return SetCell(mRows(row), mCols(col), value)
+            SetData = SetCell(mRows(row), mCols(col), value)
+            mView.RefreshEdit()
         End Function
 
         Public Function SetData(row As Integer, colName As String, value As Object) As Boolean
-            Return SetCell(mRows(row), ColByName(colName), value)
+            SetData = SetCell(mRows(row), ColByName(colName), value)
+            mView.RefreshEdit()
         End Function
 
         Public Sub SetCellStyle(row As Integer, col As Integer, style As CellStyle)
@@ -518,11 +521,6 @@ Namespace C1.Win.C1FlexGrid
                 Dim cb As FlexComboEditor = TryCast(mView.EditingControl, FlexComboEditor)
                 If cb IsNot Nothing Then cb.DroppedDown = True
             End If
-        End Sub
-
-        ' A choice in a drop-down is stored at once.
-        Private Sub View_CurrentCellDirtyStateChanged(sender As Object, e As EventArgs) Handles mView.CurrentCellDirtyStateChanged
-            If mView.IsCurrentCellDirty AndAlso TypeOf mView.EditingControl Is FlexComboEditor Then mView.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
 
         Private Sub View_Leave(sender As Object, e As EventArgs) Handles mView.Leave

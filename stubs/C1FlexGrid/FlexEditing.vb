@@ -108,10 +108,13 @@ Namespace C1.Win.C1FlexGrid
             If selectAll AndAlso DropDownStyle = ComboBoxStyle.DropDown Then Me.SelectAll()
         End Sub
 
+        ' A choice in a drop-down is stored at once (Mono's NotifyCurrentCellDirty raises no
+        ' CurrentCellDirtyStateChanged, so the edit is committed here).
         Private Sub NotifyChange()
             If mSetting OrElse EditingControlDataGridView Is Nothing Then Return
             mChanged = True
             EditingControlDataGridView.NotifyCurrentCellDirty(True)
+            EditingControlDataGridView.CommitEdit(DataGridViewDataErrorContexts.Commit)
         End Sub
 
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
