@@ -180,6 +180,8 @@ Public Class QualeZoLibraryTests
             Assert.Equal(strShown, Invoke(Function() String.Join(" ", {box.cmdYes, box.cmdOK, box.cmdNo, box.cmdCancel}.Where(Function(b) b.Visible).OrderBy(Function(b) b.Left).Select(Function(b) b.Text))))
             Assert.Equal({123}, Invoke(Function() box.Controls.OfType(Of Button)().Where(Function(b) b.Visible).Select(Function(b) b.Top).Distinct().ToArray()))
             Assert.Equal("Event Send it now?", Invoke(Function() box.lblTitle.Text & " " & box.lblMessage.Text))
+            ' The buttons' placeholder art is transparent: it hides none of their text
+            Assert.Equal(0, Invoke(Function() DirectCast(box.cmdYes.ImageList.Images(box.cmdYes.ImageIndex), Drawing.Bitmap).GetPixel(8, 8).A))
             Invoke(Sub() CType(box.Controls(strClick), Button).PerformClick())
             WaitFor(Function() If(result = expected, "ok", Nothing), "result")
         Finally

@@ -71,6 +71,8 @@ Public Class SessionTests
         WaitFor(Function() If(Invoke(Function() gfrmMain.mnuTools.Visible AndAlso gfrmMain.mnuLogOut.Enabled), "ok", Nothing), "log-on")
         Assert.Equal("expired", Invoke(Function() gCredential.SelectSingleNode("//user/@name").InnerText))
         Assert.False(Invoke(Function() gblnIsSiteController))
+        ' The closed dialog is disposed, not left to a finalizer on another thread (where Mono fails)
+        Assert.True(Invoke(Function() chg.IsDisposed))
 
         ' The new password is the one the site now takes.
         App.LogOn("expired", "renewed2")
@@ -116,6 +118,10 @@ Public Class SessionTests
         Post(Sub() gfrmMain.mnuAbout.PerformClick())
         about = WaitForForm(Of frmAbout)()
         Dim lines As String() = Invoke(Function() about.lstVersions.Items.Cast(Of Object).Select(Function(o) o.ToString).Concat({about.lblAppName.Text}).ToArray())
+        ' Laid out as designed (Mono rescales a form to its fonts), so the title and the whole
+        ' description show; the program's version has no source revision.
+        Assert.Equal({22, 82}, Invoke(Function() {about.lblAppName.Height, about.lblDescription.Height}))
+        Assert.Equal("1.0.0", FileVersionInfo.GetVersionInfo(GetType(frmMain).Assembly.Location).ProductVersion)
         Invoke(Sub() about.cmdOK.PerformClick())
         LoggedOff()
         Assert.Equal(My.Application.Info.ProductName, lines.Last())
@@ -155,8 +161,10 @@ Public Class SessionTests
                  End Try
              End Sub)
         Dim dlg As frmException = WaitForForm(Of frmException)()
-        Assert.Equal(strMark, Invoke(Function() dlg.lblError.Text))
+        ' No line position: its caption is hidden
+        Dim strShown As String = Invoke(Function() dlg.lblError.Text & "|" & dlg.lbllblLinePOS.Visible)
         Invoke(Sub() dlg.Close())
+        Assert.Equal(strMark & "|False", strShown)
         Assert.Contains(strMark, File.ReadAllText(strLog))
     End Sub
 
@@ -252,7 +260,17 @@ Public Class SessionTests
                 Assert.Equal(If(blnOK, strNew & "\TLogs\", strOld), key.GetValue("FilePath"))
                 Assert.Equal(blnOK, Directory.Exists(strNew & "/TLogs/Site 1") AndAlso Not Directory.Exists(strOld))
             Next
+            ' Per user after shared: the data folder goes under My Documents (Mono has no Public Documents)
+            gblnSharedData = True
+            Post(Sub() gfrmMain.mnuOptions.PerformClick())
+            opts = WaitForForm(Of frmOptions)()
+            Invoke(Sub() opts.txtUserDirName.Text = strNew & "\")
+            Post(Sub() opts.optDataPerUser.PerformClick())
+            Assert.Contains("not share data", AnswerMessage(DialogResult.Yes))
+            Assert.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Ixdara\", Invoke(Function() opts.txtUserDirName.Text))
+            Invoke(Sub() opts.cmdCancel.PerformClick())
         Finally
+            gblnSharedData = False
             gblnTransForceArchive = False
             gstrTLogDataPath = strOld
             key = Registry.CurrentUser.CreateSubKey(gstrApplicationKey)
@@ -276,7 +294,7 @@ Public Class SessionTests
         Dim info As New ProcessStartInfo("xvfb-run", "-a bash -c """ & strScript & """") With {.UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)}
         If Directory.Exists(strHome) Then Directory.Delete(strHome, True)
         Directory.CreateDirectory(Path.GetDirectoryName(strValues))
-        File.WriteAllText(strValues, "<values><value name=""BackgroundColor"" type=""int"">2</value></values>")
+        File.WriteAllText(strValues, "<values><value name=""BackgroundColor"" type=""int"">2</value><value name=""frmMainPos"" type=""string"">60,40,400,300</value></values>")
         info.EnvironmentVariables("HOME") = strHome
         info.EnvironmentVariables("MONO_IOMAP") = "all"
 
@@ -286,7 +304,8 @@ Public Class SessionTests
         End Using
         Assert.True(Directory.Exists(Path.Combine(strHome, "Ixdara/Site Management Tools/Transaction Manager/TLogs")))
         Dim strXml As String = File.ReadAllText(strValues).Replace(vbLf, " ")
-        Assert.Matches("""frmMainPos""\s+type=""string"">\d+,\d+,\d+,\d+<", strXml)
+        ' The start restored the saved position (no move before Load overwrote it).
+        Assert.Matches("""frmMainPos""\s+type=""string"">60,40,400,300<", strXml)
         Assert.Contains("""BackgroundColor"" type=""int"">2<", strXml)
     End Sub
 

@@ -110,6 +110,23 @@ Public Class TViewerTests
             WaitFor(Function() If(f.grdTrans.Rows.Count = 2 AndAlso Cell(f, 1, "trannum") = "10206", "", Nothing), "journal row")
             PressKey(f.grdTrans, "F9")
             WaitFor(Function() If(f.grdTrans.Rows.Count = 7, "", Nothing), "filter off")
+            ' A value picked from a drop-down is in the cell at once: the filter applies it
+            Invoke(Sub()
+                       Dim view As DataGridView = f.grdExtCrit.Controls.OfType(Of DataGridView)().First()
+                       f.grdExtCrit.SetData(2, 1, "=")
+                       f.grdExtCrit.Select(2, 2)
+                       view.BeginEdit(False)
+                       Dim cb As ComboBox = DirectCast(view.EditingControl, ComboBox)
+                       cb.SelectedIndex = cb.Items.IndexOf("2")
+                   End Sub)
+            Post(Sub() f.tcmdFilter.PerformClick())
+            WaitFor(Function() If(f.grdTrans.Rows.Count = 3, "", Nothing), "register 2 rows")
+            ' Applying again clears the value, in the open drop-down too: leaving it stores nothing
+            Invoke(Sub()
+                       f.tcmdFilter.PerformClick()
+                       f.grdExtCrit.Controls.OfType(Of DataGridView)().First().EndEdit()
+                   End Sub)
+            Assert.Equal("", Convert.ToString(Invoke(Function() f.grdExtCrit.GetData(2, 2))))
             ' Nothing chosen
             Post(Sub() f.tcmdFilter.PerformClick())
             Assert.Equal("Nothing to Filter on!", AnswerMessage())
@@ -192,6 +209,13 @@ Public Class TViewerTests
             Post(Sub() f.tcmdFind.PerformClick())
             Assert.Contains("Start from Beginning?", AnswerMessage(DialogResult.Yes))
             WaitFor(Function() If(current() = "2,7", "", Nothing), "wrapped hit on row 2")
+            ' After the wrap the search ends at the last row: past row 6 it asks again
+            For Each strHit As String In {"4,7", "6,7"}
+                Invoke(Sub() f.mnuEditFindNext.PerformClick())
+                Assert.Equal(strHit, current())
+            Next
+            Post(Sub() f.tcmdFind.PerformClick())
+            Assert.Contains("Start from Beginning?", AnswerMessage(DialogResult.No))
             ' deptname is a hidden column
             Post(Sub() f.cmnuFindThisItem.PerformClick())
             inp = WaitForForm(Of frmInput)()
@@ -285,6 +309,14 @@ Public Class TViewerTests
                     Assert.Equal(item.Item2, String.Join("|", lines))
                 End If
             Next
+            ' No rows: nothing to copy leaves the clipboard as it is
+            SetExtCriteria(f, "Cashier|<>|BOB")
+            Invoke(Sub()
+                       f.mnuViewApplyFilter.PerformClick()
+                       Clipboard.SetText("kept")
+                   End Sub)
+            Post(Sub() f.mnuEditCopyEntireGrid.PerformClick())
+            Assert.Equal("kept", Invoke(Function() If(gfrmException IsNot Nothing AndAlso gfrmException.Visible, gfrmException.lblError.Text, Clipboard.GetText())))
         Finally
             CloseViewer(f)
         End Try
