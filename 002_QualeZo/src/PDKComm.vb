@@ -81,7 +81,7 @@ Friend Class PDKComm
                 If Not String.IsNullOrEmpty(postData) Then
                     'Send some data from a string
                     webReq.Method = "POST"
-                    dataBytes = (New ASCIIEncoding()).GetBytes(postData)
+                    dataBytes = (New UTF8Encoding(False)).GetBytes(postData)
                     webReq.ContentType = "application/x-qbxm"
                     webReq.ContentLength = dataBytes.Length
                     webReq.GetRequestStream.Write(dataBytes, 0, dataBytes.Length)
@@ -92,9 +92,9 @@ Friend Class PDKComm
 
                 Try
                     webReq = Nothing
-                    'Fall back to SSL 3.0
+                    'Try once more, over TLS 1.2 as well
                     System.Net.ServicePointManager.Expect100Continue = True
-                    System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Ssl3
+                    System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12
                     webReq = WebRequest.CreateHttp(url)
                     webReq.ServerCertificateValidationCallback = AddressOf Me.ServerCertificateValidationCallback
                     webReq.Timeout = mConnectTimeout
@@ -104,7 +104,7 @@ Friend Class PDKComm
                     If Not String.IsNullOrEmpty(postData) Then
                         'Send some data from a string
                         webReq.Method = "POST"
-                        dataBytes = (New ASCIIEncoding()).GetBytes(postData)
+                        dataBytes = (New UTF8Encoding(False)).GetBytes(postData)
                         webReq.ContentType = "application/x-qbxm"
                         webReq.ContentLength = dataBytes.Length
                         webReq.GetRequestStream.Write(dataBytes, 0, dataBytes.Length)

@@ -344,12 +344,13 @@ Public Class clsHTTPConnection
         Return gotData
     End Function
     ''' <summary>
-    ''' Clears mCGIApp and mCgiBin for good, so a later GetData, PostData or export throws
-    ''' MissingFieldException until CGIApplication is set again. The cgi-bin segment stays out of
-    ''' every URL until cgiBin is set again.
+    ''' Builds the URL without the CGI application and the cgi-bin segment, then puts both back for
+    ''' the calls that follow.
     ''' </summary>
     Public Function GetFile(ByVal fPath As String) As Boolean
         Dim rtnURL As String = ""
+        Dim strCGIApp As String = mCGIApp
+        Dim strCgiBin As String = mCgiBin
         Dim str2Response As String = ""
         Dim gotData As Boolean = False
 
@@ -362,6 +363,8 @@ Public Class clsHTTPConnection
                 mCGIApp = ""
                 mCgiBin = ""
                 rtnURL = BuildURL()
+                mCGIApp = strCGIApp
+                mCgiBin = strCgiBin
                 rtnURL = rtnURL & fPath
                 If Not (mHttp Is Nothing) Then
                     mHttp = Nothing
@@ -431,9 +434,8 @@ Public Class clsHTTPConnection
             rtnURL = BuildURL()
             queryString = BuildQueryString()
             ' Parameters travel in the body, not the URL: the query string, two gcstrCrLf, the
-            ' payload XML, then two more. payload is read here unconditionally, so it must not be
-            ' Nothing.
-            str2Send = queryString & modCommonGlobal.gcstrCrLf & modCommonGlobal.gcstrCrLf & payload.OuterXml & modCommonGlobal.gcstrCrLf & modCommonGlobal.gcstrCrLf
+            ' payload XML (none when payload is Nothing), then two more.
+            str2Send = queryString & modCommonGlobal.gcstrCrLf & modCommonGlobal.gcstrCrLf & If(payload Is Nothing, "", payload.OuterXml) & modCommonGlobal.gcstrCrLf & modCommonGlobal.gcstrCrLf
 
             If Not (mHttp Is Nothing) Then
                 mHttp = Nothing
@@ -599,10 +601,10 @@ Public Class clsHTTPConnection
                         nodeList.Add(nl)
                     Next
                     Dim iter As Integer
-                    ' 25,000 PLUs give 25000 \ 10000 = 2, plus 1, so three passes of 10,000,
-                    ' 10,000 and 5,000.
+                    ' 25,000 PLUs give 25000 \ 10000 = 2, plus 1 for the rest, so three passes of
+                    ' 10,000, 10,000 and 5,000. 20,000 PLUs have no rest and take two passes.
                     Dim no_plus As Integer = nodeList.Count \ 10000
-                    no_plus += 1
+                    If nodeList.Count Mod 10000 <> 0 Then no_plus += 1
                     Dim numnodes As Integer
                     Dim j As Integer
                     Dim mStringWriter As System.IO.StringWriter
@@ -703,8 +705,7 @@ Public Class clsHTTPConnection
 
                 For i = 1 To no_items
                     tempnode = doc.ImportNode(nodeslistbuild.Item(i - 1), True).CloneNode(True)
-                    ' Appends to the document root after ItemMaintenance, not inside it.
-                    doc.SelectSingleNode("/*", ns).AppendChild(tempnode)
+                    doc.SelectSingleNode("//nax:ItemMaintenance", nsmgr).AppendChild(tempnode)
 
                     ' Posts after every 10,000th item and then rebuilds the header. For example,
                     ' 25,000 items post at 10,000 and at 20,000, and the last 5,000 go in the
@@ -740,15 +741,17 @@ Public Class clsHTTPConnection
                     End If
                 Next
 
-                ' This final post always runs, whatever the item count.
-                Dim mStringWriter3 = New System.IO.StringWriter()
-                Dim mXmlTextWriter3 = New System.Xml.XmlTextWriter(mStringWriter3)
-                doc.WriteTo(mXmlTextWriter3)
-                queryString = mStringWriter3.ToString()
-                mHttp.send(rtnURL, "POST", queryString)
-                mDom = mHttp.responseDOM
-                TestResponseStatus()
-                modCommonGlobal.CheckForFault(mDom)
+                ' The final post sends the items left over, if any.
+                If no_items Mod 10000 <> 0 Then
+                    Dim mStringWriter3 = New System.IO.StringWriter()
+                    Dim mXmlTextWriter3 = New System.Xml.XmlTextWriter(mStringWriter3)
+                    doc.WriteTo(mXmlTextWriter3)
+                    queryString = mStringWriter3.ToString()
+                    mHttp.send(rtnURL, "POST", queryString)
+                    mDom = mHttp.responseDOM
+                    TestResponseStatus()
+                    modCommonGlobal.CheckForFault(mDom)
+                End If
 
             Else
                 'tempDom is the Dom loaded from the provided file path. it has a body, not the actual file.

@@ -99,6 +99,7 @@ Public Class clsRegistry
                 Return 0
             Else
                 intValue = CInt(clsKeySection.GetValue(mstrValueKey))
+                clsKeySection.Close()
             End If
 
             Return intValue
@@ -141,7 +142,11 @@ Public Class clsRegistry
                 clsKeySection = Registry.Users.OpenSubKey(mstrSectionKey, False)
         End Select
 
-        Return Not clsKeySection Is Nothing AndAlso clsKeySection.GetValue(mstrValueKey) IsNot Nothing
+        Try
+            Return Not clsKeySection Is Nothing AndAlso clsKeySection.GetValue(mstrValueKey) IsNot Nothing
+        Finally
+            If Not clsKeySection Is Nothing Then clsKeySection.Close()
+        End Try
     End Function 'ValueExists
 
     Public Property KeyStringValue() As String
@@ -160,11 +165,15 @@ Public Class clsRegistry
                     clsKeySection = Registry.Users.OpenSubKey(mstrSectionKey, False)
             End Select
 
-            If clsKeySection Is Nothing OrElse clsKeySection.GetValue(mstrValueKey) Is Nothing Then
-                Return ""
-            Else
-                Return clsKeySection.GetValue(mstrValueKey).ToString
-            End If
+            Try
+                If clsKeySection Is Nothing OrElse clsKeySection.GetValue(mstrValueKey) Is Nothing Then
+                    Return ""
+                Else
+                    Return clsKeySection.GetValue(mstrValueKey).ToString
+                End If
+            Finally
+                If Not clsKeySection Is Nothing Then clsKeySection.Close()
+            End Try
         End Get
         Set(ByVal Value As String)
             Dim clsKeySection As RegistryKey = Nothing
@@ -180,11 +189,13 @@ Public Class clsRegistry
                     clsKeySection = Registry.Users.OpenSubKey(mstrSectionKey, True)
             End Select
 
-            If Not mstrValueKey Is Nothing Then
-                clsKeySection.SetValue(mstrValueKey, CType(Value, Object))
-            End If
+            If Not clsKeySection Is Nothing Then
+                If Not mstrValueKey Is Nothing Then
+                    clsKeySection.SetValue(mstrValueKey, CType(Value, Object))
+                End If
 
-            clsKeySection.Close()
+                clsKeySection.Close()
+            End If
         End Set
     End Property 'KeyStringValue
 
@@ -204,12 +215,16 @@ Public Class clsRegistry
                     clsKeySection = Registry.Users.OpenSubKey(mstrSectionKey, False)
             End Select
 
-            If clsKeySection Is Nothing OrElse clsKeySection.GetValue(mstrValueKey) Is Nothing Then
-                Return Nothing
-            Else
-                Dim strA() As String = (CType(clsKeySection.GetValue(mstrValueKey), String()))
-                Return strA
-            End If
+            Try
+                If clsKeySection Is Nothing OrElse clsKeySection.GetValue(mstrValueKey) Is Nothing Then
+                    Return Nothing
+                Else
+                    Dim strA() As String = (CType(clsKeySection.GetValue(mstrValueKey), String()))
+                    Return strA
+                End If
+            Finally
+                If Not clsKeySection Is Nothing Then clsKeySection.Close()
+            End Try
         End Get
         Set(ByVal Value As String())
             Dim clsKeySection As RegistryKey = Nothing
@@ -225,11 +240,13 @@ Public Class clsRegistry
                     clsKeySection = Registry.Users.OpenSubKey(mstrSectionKey, True)
             End Select
 
-            If Not mstrValueKey Is Nothing Then
-                clsKeySection.SetValue(mstrValueKey, CType(Value, Object), RegistryValueKind.MultiString)
-            End If
+            If Not clsKeySection Is Nothing Then
+                If Not mstrValueKey Is Nothing Then
+                    clsKeySection.SetValue(mstrValueKey, CType(Value, Object), RegistryValueKind.MultiString)
+                End If
 
-            clsKeySection.Close()
+                clsKeySection.Close()
+            End If
         End Set
     End Property 'KeyStringArrayValue
 
@@ -275,20 +292,21 @@ Public Class clsRegistry
 
         Select Case mhndlClassKey
             Case RegistryHive.CurrentUser
-                clsKeySection = Registry.CurrentUser.OpenSubKey(mstrSectionKey)
+                clsKeySection = Registry.CurrentUser.OpenSubKey(mstrSectionKey, True)
             Case RegistryHive.LocalMachine
-                clsKeySection = Registry.LocalMachine.OpenSubKey(mstrSectionKey)
+                clsKeySection = Registry.LocalMachine.OpenSubKey(mstrSectionKey, True)
             Case RegistryHive.ClassesRoot
-                clsKeySection = Registry.ClassesRoot.OpenSubKey(mstrSectionKey)
+                clsKeySection = Registry.ClassesRoot.OpenSubKey(mstrSectionKey, True)
             Case RegistryHive.Users
-                clsKeySection = Registry.Users.OpenSubKey(mstrSectionKey)
+                clsKeySection = Registry.Users.OpenSubKey(mstrSectionKey, True)
         End Select
 
-        clsKeySection.DeleteSubKey(mstrValueKey)
+        clsKeySection.DeleteValue(mstrValueKey)
 
-        If clsKeySection.OpenSubKey(mstrValueKey) Is Nothing Then
+        If clsKeySection.GetValue(mstrValueKey) Is Nothing Then
             DeleteValue = True
         End If
+        clsKeySection.Close()
     End Function 'DeleteValue
 
     Public Sub EnumerateValues(ByRef sKeyNames As String(), ByRef iKeyCount As Integer)

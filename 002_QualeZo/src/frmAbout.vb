@@ -175,9 +175,9 @@ Partial Public Class frmAbout
             lstVersions.Items.Add("Item" & gcstrTab & "Version" & gcstrTab & "Release Date - Time")
             lstVersions.Items.Add(gcstrAboutUnderline)
             lstVersions.Items.Add("")
-            ' The creation time of the executable is shown as this program's release time. The
-            ' relative file name is resolved against the current directory.
-            lstVersions.Items.Add(gstrApplicationName & gcstrTab & gstrApplicationVersion & gcstrTab & File.GetCreationTime(My.Application.Info.AssemblyName & ".exe").ToString("yyyy-MM-dd - HH:mm:ss"))
+            ' The creation time of the executable in the program's folder is shown as this
+            ' program's release time.
+            lstVersions.Items.Add(gstrApplicationName & gcstrTab & gstrApplicationVersion & gcstrTab & File.GetCreationTime(gstrStartupPath & My.Application.Info.AssemblyName & ".exe").ToString("yyyy-MM-dd - HH:mm:ss"))
             lstVersions.Items.Add("")
             If gblnLoggedIn = True Then
                 Try

@@ -37,6 +37,7 @@ Public Class frmBELTERIXMsgBox
                 Me.cmdCancel.Visible = False
             Case MessageBoxButtons.OKCancel
                 Me.cmdOK.Location = New System.Drawing.Point(332, 123)
+                Me.cmdOK.Visible = True
                 Me.cmdYes.Visible = False
                 Me.cmdNo.Visible = False
                 Me.cmdCancel.Visible = True
@@ -90,6 +91,7 @@ Public Class frmBELTERIXMsgBox
     End Sub
 
     Private Sub pbClose_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pbClose.Click
+        Me.tmrOpen.Enabled = False
         Me.tmrClose.Enabled = True
     End Sub
 

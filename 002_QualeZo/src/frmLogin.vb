@@ -203,14 +203,14 @@ Public Class frmLogin
                 gHttpConn.CGIApplication = gHttpConn.CGIDefault
                 gHttpConn.SiteIP = txtLoginIP.Text
 
-                If txtUserName.Text = "" Then
+                If txtUserName.Text = "" OrElse txtUserName.Text = "Enter your username" Then
                     DisplayMessage("Username required", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, Nothing)
                     Exit Sub
                 Else
                     gHttpConn.User = txtUserName.Text
                 End If
 
-                If txtPassword.Text = "" Then
+                If txtPassword.Text = "" OrElse txtPassword.Text = "Enter your password" Then
                     DisplayMessage("Password required", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, Nothing)
                     Exit Sub
                 Else

@@ -234,6 +234,7 @@ Public Module modCommonGlobal
             frmBELTERIXMsgBox.Visible = False
             frmBELTERIXMsgBox.setMsg(Message, Title, Butt, Icon)
             Result = frmBELTERIXMsgBox.ShowDialog
+            frmBELTERIXMsgBox.Dispose()
         ElseIf Source IsNot Nothing Then
             Result = MessageBox.Show(Source, Message, Title, Butt, Icon)
         Else
@@ -464,6 +465,8 @@ Public Module modCommonGlobal
         Catch ex As Exception
             tempDOM = Nothing
             ProcessException(ex, mName, System.Reflection.MethodBase.GetCurrentMethod.Name, True)
+        Finally
+            gHttpConn.ResetParams()
         End Try
 
         Return tempDOM
@@ -671,7 +674,7 @@ Public Module modCommonGlobal
                             strTemp = strTemp & If(String.IsNullOrEmpty(attr.Prefix), "", attr.Prefix & ":") & attr.LocalName & "='" & attr.InnerText & "'"
                             If Not tmpNSMgr.HasNamespace(attr.LocalName) Then
                                 tmpNSMgr.AddNamespace(attr.LocalName, attr.InnerText)
-                            ElseIf tmpNSMgr.LookupNamespace(attr.LocalName) <> attr.InnerText Then
+                            ElseIf tmpNSMgr.LookupNamespace(attr.LocalName) = attr.InnerText Then
                                 tmpNSMgr.AddNamespace(attr.LocalName, attr.InnerText)
                             Else
                                 Throw New ApplicationException("Namespace already exists and trying to add different value")
@@ -1118,7 +1121,7 @@ Public Module modCommonGlobal
                 exLogFile = gstrErrorLogPath & "Exceptions-" & Date.Today.ToString("yyyy-MM-dd") & ".log"
 
                 Using oWrite As New StreamWriter(exLogFile, True)
-                    oWrite.WriteLine("Exception information from " & gstrApplicationName & " - " & DateTime.Now.ToString("yyyy-MM-dd hh:mm:ss"))
+                    oWrite.WriteLine("Exception information from " & gstrApplicationName & " - " & DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
                     oWrite.WriteLine(msg)
                     oWrite.WriteLine("")
                     oWrite.WriteLine("*************************************************************************************************************************")
@@ -1170,8 +1173,8 @@ Public Module modCommonGlobal
                             .lblStackTrace.Text = "XML Raw Text:"
                             .txtStackTrace.Text = XMLText
                         End If
-                        If Not String.IsNullOrEmpty(stkTrcStr) Then
-                            .txtStackTrace.Text = stkTrcStr
+                        If Not String.IsNullOrEmpty(stkTrcStr) OrElse XMLText <> "" Then
+                            If XMLText = "" Then .txtStackTrace.Text = stkTrcStr
                             .lblStackTrace.Visible = True
                             .txtStackTrace.Visible = True
                         Else
@@ -1218,6 +1221,7 @@ Public Module modCommonGlobal
 
                         If blnURIExist = True Then
                             .lbllblOtherInfo.Text = "Source URI:"
+                            .lblOtherInfo.Text = srcURI
                             If String.IsNullOrEmpty(typeName) Then
                                 .lblOtherInfo.Visible = False
                                 .lbllblOtherInfo.Visible = False

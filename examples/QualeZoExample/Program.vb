@@ -35,7 +35,6 @@ Module Program
 
         ' 31: a plain file, the PLU page through PostData, the exports and the imports.
         If gHttpConn.GetFile("config/siteinfo.xml") Then Console.WriteLine("GetFile: " & gHttpConn.Dom.OuterXml)
-        gHttpConn.cgiBin = "cgi-bin"
         pluDom.LoadXml(conf.GetPLUPageRequest())
         gHttpConn.CGIApplication = gHttpConn.CGIPLU
         gHttpConn.SetParam("cmd", "vPLUs")

@@ -29,7 +29,8 @@ Public Class QualeZoLibraryTests
                              Dim list As New List(Of String)
                              Try
                                  list.Add(gHttpConn.GetFile("config/siteinfo.xml") & " " & gHttpConn.Dom.DocumentElement.GetAttribute("storeNumber"))
-                                 ResetConnection()
+                                 ' GetFile leaves the CGI application and cgi-bin as they were
+                                 gHttpConn.ResetParams()
                                  pluDom.LoadXml(conf.GetPLUPageRequest())
                                  gHttpConn.CGIApplication = gHttpConn.CGIPLU
                                  gHttpConn.SetParam("cmd", "vPLUs")
@@ -44,6 +45,27 @@ Public Class QualeZoLibraryTests
                              Return list.ToArray()
                          End Function)
         Assert.Equal({"True 0417", "True 1 5", "True True", "True True"}, results)
+
+        ' PostData without a payload posts the parameters alone
+        Dim strPosted As String = Nothing
+        Post(Sub()
+                 gHttpConn.SetParam("cmd", "vrefinteg")
+                 strPosted = gHttpConn.PostData() & " " & gHttpConn.Dom.DocumentElement.LocalName
+                 ResetConnection()
+             End Sub)
+        Assert.Equal("True refInteg", WaitFor(Function() strPosted, "PostData without a payload"))
+        ' A post that cannot connect is tried once more over TLS 1.2, and the process keeps TLS 1.2
+        Assert.Equal("refused", Invoke(Function()
+                                           Try
+                                               gHttpConn.SiteIP = "localhost:1"
+                                               Return gHttpConn.PostData(New XmlDocument).ToString()
+                                           Catch ex As FaultException
+                                               Return "refused"
+                                           Finally
+                                               gHttpConn.SiteIP = gstrHostAddress
+                                           End Try
+                                       End Function))
+        Assert.Equal(Net.SecurityProtocolType.Tls12, Net.ServicePointManager.SecurityProtocol)
     End Sub
 
     ''' <summary>PLUs go 10,000 to a post, NAXML items likewise: 10,001 records make two posts, the last of one record.</summary>
@@ -59,13 +81,15 @@ Public Class QualeZoLibraryTests
         Using writer As New StreamWriter(strFile)
             If strCommand = "PLUs" Then
                 writer.Write("<domain:PLUs xmlns:domain='urn:belterix-sapphire:np.domain.2001-07-01'>")
-                For i As Integer = 1 To 10001
+                writer.Write("<domain:PLU><upc>9000000000000</upc><upcModifier>000</upcModifier><description>CAFÉ</description></domain:PLU>")
+                For i As Integer = 1 To 10000
                     writer.Write("<domain:PLU><upc>9" & i.ToString("D12") & "</upc><upcModifier>000</upcModifier><price>1.00</price></domain:PLU>")
                 Next
                 writer.Write("</domain:PLUs>")
             Else
                 writer.Write("<NAXML-MaintenanceRequest version='3.4' xmlns='http://www.naxml.org/POSBO/Vocabulary/2003-10-16'><TransmissionHeader><StoreLocationID>0417</StoreLocationID></TransmissionHeader><ItemMaintenance><TableAction type='update'/><RecordAction type='addchange'/>")
-                For i As Integer = 1 To 10001
+                writer.Write("<ITTDetail><ItemCode><POSCode>9000000000000</POSCode></ItemCode><ITTData><Description>CAFÉ</Description></ITTData></ITTDetail>")
+                For i As Integer = 1 To 10000
                     writer.Write("<ITTDetail><ItemCode><POSCode>9" & i.ToString("D12") & "</POSCode></ItemCode></ITTDetail>")
                 Next
                 writer.Write("</ItemMaintenance></NAXML-MaintenanceRequest>")
@@ -83,6 +107,15 @@ Public Class QualeZoLibraryTests
                           End Function)
         Assert.Equal("True 1", strReply)
         Assert.Equal(2, PostsInTrace(strCommand) - intBefore)
+        ' The site got the accented text intact, and each item inside ItemMaintenance
+        If strCommand = "PLUs" Then
+            Assert.Contains("CAFÉ", File.ReadAllText(Path.Combine(UploadsFolder, "..", "plus.xml")))
+        Else
+            Dim stored As New XmlDocument
+            stored.Load(Directory.GetFiles(UploadsFolder, "Maintenance.Item.*.xml").OrderBy(Function(f) f).Reverse().Skip(1).First())
+            Assert.Contains("CAFÉ", stored.OuterXml)
+            Assert.Equal(10000, stored.DocumentElement.Item("ItemMaintenance", stored.DocumentElement.NamespaceURI).SelectNodes("*[local-name()='ITTDetail']").Count)
+        End If
     End Sub
 
     ''' <summary>The program runs with /DEBUG, so PDKComm writes every request's URL to the trace.</summary>
@@ -90,6 +123,21 @@ Public Class QualeZoLibraryTests
         Dim strTrace As String = File.ReadAllText(gstrTraceFileName)
         Return (strTrace.Length - strTrace.Replace("&cmd=u" & strCommand, "").Length) \ ("&cmd=u" & strCommand).Length
     End Function
+
+    ''' <summary>The registry wrapper deletes a value, and writes to a section that is not there change nothing.</summary>
+    <Fact>
+    Public Sub RegistryDeletesAValueAndSkipsWritesToAMissingSection()
+        Dim reg As New clsRegistry With {.ClassKey = Microsoft.Win32.RegistryHive.CurrentUser, .SectionKey = "Software\RegistryTest", .ValueKey = "Name"}
+
+        reg.CreateSectionKey()
+        reg.KeyStringValue = "value"
+        Assert.True(reg.DeleteValue())
+        Assert.False(reg.ValueExists())
+        reg.DeleteKey()
+        reg.KeyStringValue = "value"
+        reg.KeyStringArrayValue = {"a", "b"}
+        Assert.False(reg.KeyExists)
+    End Sub
 
     <Theory>
     <InlineData("Ab9", "Ab9")>

@@ -42,6 +42,20 @@ Public Class SessionTests
         Post(Sub() login.cmdLogin.PerformClick())
         Assert.Contains("Password required", AnswerMessage())
         WaitFor(Function() If(Invoke(Function() login.IsDisposed AndAlso Not gblnLoggedIn AndAlso Not gfrmMain.mnuTools.Visible), "ok", Nothing), "closed Log On")
+        ' A box that still shows its placeholder is empty: no user stored, then no password typed
+        Registry.CurrentUser.OpenSubKey(gstrCommonKey, True).DeleteValue("Username", False)
+        For Each strUser As String In {"", "manager"}
+            Dim strTyped As String = strUser
+            Post(Sub() gfrmMain.mnuLogIn.PerformClick())
+            login = WaitForForm(Of frmLogin)()
+            Invoke(Sub()
+                       login.txtLoginIP.Text = App.SiteAddress
+                       If strTyped <> "" Then login.txtUserName.Text = strTyped
+                   End Sub)
+            Post(Sub() login.cmdLogin.PerformClick())
+            Assert.Contains(If(strTyped = "", "Username required", "Password required"), AnswerMessage())
+            WaitFor(Function() If(Invoke(Function() login.IsDisposed), "ok", Nothing), "closed Log On")
+        Next
 
         Post(Sub() gfrmMain.mnuLogIn.PerformClick())
         App.LogOn()
@@ -118,6 +132,9 @@ Public Class SessionTests
         Post(Sub() gfrmMain.mnuAbout.PerformClick())
         about = WaitForForm(Of frmAbout)()
         Dim lines As String() = Invoke(Function() about.lstVersions.Items.Cast(Of Object).Select(Function(o) o.ToString).Concat({about.lblAppName.Text}).ToArray())
+        ' Its request leaves only the cookie on the shared connection
+        Dim build As Reflection.MethodInfo = GetType(clsHTTPConnection).GetMethod("BuildQueryString", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+        Assert.Equal("cookie=" & gstrCookie, Invoke(Function() build.Invoke(gHttpConn, Nothing)))
         ' Laid out as designed (Mono rescales a form to its fonts), so the title and the whole
         ' description show; the program's version has no source revision.
         Assert.Equal({22, 82}, Invoke(Function() {about.lblAppName.Height, about.lblDescription.Height}))
