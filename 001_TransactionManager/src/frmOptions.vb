@@ -104,7 +104,8 @@ Friend Class frmOptions
 
         DisplayMessage("In the following dialog, pleased select the Top Level folder to move other data files to (not TLogs). The folders 'Ixdara\Site Management Tools\Transaction Manager' will be appended to the selected path", "Notice", MessageBoxButtons.OK, MessageBoxIcon.Exclamation, Nothing)
 
-        foldDialog.SelectedPath = txtUserDirName.Text
+        ' Starts from the top-level folder, above the appended folders.
+        foldDialog.SelectedPath = txtUserDirName.Text.Replace("Ixdara\Site Management Tools\" & gstrApplicationName & "\", "")
         foldDialog.Description = "Select New User Data Folder:"
         foldDialog.ShowNewFolderButton = True
 
@@ -135,7 +136,8 @@ Friend Class frmOptions
 
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
-            If Not String.IsNullOrEmpty(mstrNewTLogPath) Then
+            ' A new path naming the folder already in use moves nothing.
+            If Not String.IsNullOrEmpty(mstrNewTLogPath) AndAlso String.Compare(Path.GetFullPath(mstrNewTLogPath), Path.GetFullPath(gstrTLogDataPath), True) <> 0 Then
                 ' The old TLog folder is deleted only after the copy returns, and the global is
                 ' switched last. If the copy throws, the old folder and the old path are kept. The
                 ' delete itself is never confirmed with the user.
@@ -153,7 +155,7 @@ Friend Class frmOptions
                 Directory.CreateDirectory(gstrSiteLogsPath)
             End If
 
-            If Not String.IsNullOrEmpty(mstrNewUserPath) Then
+            If Not String.IsNullOrEmpty(mstrNewUserPath) AndAlso String.Compare(Path.GetFullPath(mstrNewUserPath), Path.GetFullPath(gstrUserDataPath), True) <> 0 Then
                 My.Computer.FileSystem.CopyDirectory(gstrUserDataPath, mstrNewUserPath, True)
                 ' If the user keeps the old files, the global still moves to the new folder, and
                 ' the old copy stays behind unused.
@@ -291,7 +293,7 @@ Friend Class frmOptions
             If mstrNewTLogPath.Contains(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments)) Then
                 mstrNewTLogPath = mstrNewTLogPath.Replace(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments))
             Else
-                mstrNewTLogPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\Ixdara\" & "Site Management Tools\" & gstrApplicationName & "\"
+                mstrNewTLogPath = Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) & "\Ixdara\" & "Site Management Tools\" & gstrApplicationName & "\TLogs\"
             End If
             txtTlogDirName.Text = mstrNewTLogPath
 
@@ -324,7 +326,7 @@ Friend Class frmOptions
             If Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments) <> "" AndAlso mstrNewTLogPath.Contains(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments)) Then
                 mstrNewTLogPath = mstrNewTLogPath.Replace(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments))
             Else
-                mstrNewTLogPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Ixdara\" & "Site Management Tools\" & gstrApplicationName & "\"
+                mstrNewTLogPath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Ixdara\" & "Site Management Tools\" & gstrApplicationName & "\TLogs\"
             End If
             txtTlogDirName.Text = mstrNewTLogPath
 

@@ -235,6 +235,13 @@ Public Class SessionTests
         Dim strOld As String = Nothing
         Dim strNew As String = App.Home & "/moved"
         Dim key As RegistryKey
+        Dim browse As Action(Of frmOptions) = Sub(o)
+                                                  Post(Sub() o.cmdBrowseTLogPath.PerformClick())
+                                                  AnswerMessage()
+                                                  Dim browser As Form = WaitFor(Function() Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text.Contains("Folder")), "folder browser")
+                                                  Invoke(Sub() browser.AcceptButton.PerformClick())
+                                                  WaitFor(Function() If(Invoke(Function() browser.Visible), Nothing, "ok"))
+                                              End Sub
         App.Start()
         strOld = gstrTLogDataPath
         If Directory.Exists(strNew) Then Directory.Delete(strNew, True)
@@ -248,11 +255,7 @@ Public Class SessionTests
                            opts.chkForceArchive.Checked = True
                            opts.txtTlogDirName.Text = strNew & "/TLogs"
                        End Sub)
-                Post(Sub() opts.cmdBrowseTLogPath.PerformClick())
-                AnswerMessage()
-                Dim browser As Form = WaitFor(Function() Application.OpenForms.OfType(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Text.Contains("Folder")), "folder browser")
-                Invoke(Sub() browser.AcceptButton.PerformClick())
-                WaitFor(Function() If(Invoke(Function() browser.Visible), Nothing, "ok"))
+                browse(opts)
                 Invoke(Sub() If blnOK Then opts.cmdOK.PerformClick() Else opts.cmdCancel.PerformClick())
                 key = Registry.CurrentUser.OpenSubKey(gstrApplicationKey)
                 Assert.Equal(If(blnOK, 1, 0), key.GetValue("ForceArchive"))
@@ -260,15 +263,35 @@ Public Class SessionTests
                 Assert.Equal(If(blnOK, strNew & "\TLogs\", strOld), key.GetValue("FilePath"))
                 Assert.Equal(blnOK, Directory.Exists(strNew & "/TLogs/Site 1") AndAlso Not Directory.Exists(strOld))
             Next
-            ' Per user after shared: the data folder goes under My Documents (Mono has no Public Documents)
-            gblnSharedData = True
+            ' The preselected parent accepted again names the folder in use: OK with another change keeps it
             Post(Sub() gfrmMain.mnuOptions.PerformClick())
             opts = WaitForForm(Of frmOptions)()
-            Invoke(Sub() opts.txtUserDirName.Text = strNew & "\")
-            Post(Sub() opts.optDataPerUser.PerformClick())
-            Assert.Contains("not share data", AnswerMessage(DialogResult.Yes))
-            Assert.StartsWith(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments) & "\Ixdara\", Invoke(Function() opts.txtUserDirName.Text))
-            Invoke(Sub() opts.cmdCancel.PerformClick())
+            Invoke(Sub()
+                       opts.chkForceArchive.Checked = False
+                       opts.txtTlogDirName.Text = strNew & "/TLogs"
+                   End Sub)
+            browse(opts)
+            Post(Sub() opts.cmdOK.PerformClick())
+            WaitFor(Function() If(opts.Visible, Nothing, "ok"), "Options closed")
+            Assert.True(Directory.Exists(strNew & "/TLogs/Site 1"))
+            ' Per user after shared: the data folder goes under My Documents (Mono has no Public
+            ' Documents); either way a TLog folder outside the old Documents gets the default TLogs folder
+            For Each blnShared As Boolean In {True, False}
+                gblnSharedData = blnShared
+                Post(Sub() gfrmMain.mnuOptions.PerformClick())
+                opts = WaitForForm(Of frmOptions)()
+                Invoke(Sub()
+                           opts.txtUserDirName.Text = strNew & "\"
+                           opts.txtTlogDirName.Text = "/srv/shop/TLogs/"
+                       End Sub)
+                Post(Sub() If blnShared Then opts.optDataPerUser.PerformClick() Else opts.optDataShared.PerformClick())
+                Assert.Contains(If(blnShared, "not share data", "to share data"), AnswerMessage(DialogResult.Yes))
+                Dim strDocs As String = Environment.GetFolderPath(If(blnShared, Environment.SpecialFolder.MyDocuments, Environment.SpecialFolder.CommonDocuments)) & "\Ixdara\"
+                Dim strTLogs As String = strDocs & "Site Management Tools\" & gstrApplicationName & "\TLogs\"
+                WaitFor(Function() If(opts.txtTlogDirName.Text = strTLogs, "ok", Nothing), strTLogs)
+                If blnShared Then Assert.StartsWith(strDocs, Invoke(Function() opts.txtUserDirName.Text))
+                Invoke(Sub() opts.cmdCancel.PerformClick())
+            Next
         Finally
             gblnSharedData = False
             gblnTransForceArchive = False
