@@ -221,7 +221,7 @@ Friend Class TransMgrContext
             gfrmMain.Show()
 
         Catch exIO As IOException
-            ' Only the "cannot access the file" wording gets the message box. The match
+            ' Only the "cannot access the file" wording gets this message box. The match
             ' depends on the framework's English message text, and the file name is taken from
             ' between its first two single quotes.
             If exIO.Message.ToLower.Contains("cannot access the file") Then
@@ -234,11 +234,12 @@ Friend Class TransMgrContext
                 Windows.Forms.MessageBox.Show("Cannot access file / folder" & gcstr2CrLf & "'" & strBadFileName & "'" & _
                    gcstr2CrLf & "Please close any applications using that location or any of its sub-folders, then restart the appllication", _
                    "Failure!", MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ' This rethrows with the original stack trace kept. Main catches IOException
-                ' without showing anything more, because the user has already seen the message
-                ' box.
-                ExceptionDispatchInfo.Capture(exIO).Throw()
+            Else
+                DisplayMessage(exIO.Message, "Startup Aborted", MessageBoxButtons.OK, MessageBoxIcon.Error, Nothing)
             End If
+            ' This rethrows with the original stack trace kept. Main catches IOException
+            ' without showing anything more, because the user has already seen a message box.
+            ExceptionDispatchInfo.Capture(exIO).Throw()
         Catch exAppStart As ApplicationException
             ' This is the only place ApplicationException text is shown. Main exits on it
             ' without showing anything, so the message must be displayed before rethrowing.
