@@ -220,7 +220,7 @@ Partial Friend Class frmTViewer
             rsSales = AsyncLoadXML("rsSalesCrit.xsl", mstrTransCritXML, "")
 
 
-            If rsSales.Rows.Count > 0 Then
+            If Not rsSales Is Nothing AndAlso rsSales.Rows.Count > 0 Then
                 lstSales.DataSource = rsSales
                 lstSales.DisplayMember = "criteria"
                 lstSales.ValueMember = "filterfld"
@@ -479,26 +479,26 @@ Partial Friend Class frmTViewer
                     ' LIKE is tested before the column name, so a LIKE on Dept Id or Category Id
                     ' does a plain contains match and not the comma-bounded one below.
                     If grdExtCrit.GetData(AnIndex, 1).ToString = "LIKE" Then
-                        mstrTmpFilter = mstrTmpFilter & " " & grdExtCrit.GetData(AnIndex, 1).ToString & " '*" & grdExtCrit.GetData(AnIndex, 2).ToString.Trim & "*'"
+                        mstrTmpFilter = mstrTmpFilter & " " & grdExtCrit.GetData(AnIndex, 1).ToString & " '*" & grdExtCrit.GetData(AnIndex, 2).ToString.Trim.Replace("'", "''") & "*'"
                     ElseIf grdExtCrit.GetData(AnIndex, 0).ToString = "Dept Id" OrElse grdExtCrit.GetData(AnIndex, 0).ToString = "Category Id" Then
                         ' The Id columns hold comma-separated ids, and this pattern only matches
                         ' an id with a comma on each side. So ",3,12," matches 12 but not 1 or 2.
                         ' The stored value needs a leading and trailing comma for its first and
                         ' last id to match.
-                        mstrTmpFilter = mstrTmpFilter & " LIKE '*," & grdExtCrit.GetData(AnIndex, 2).ToString.Trim & ",*'"
+                        mstrTmpFilter = mstrTmpFilter & " LIKE '*," & grdExtCrit.GetData(AnIndex, 2).ToString.Trim.Replace("'", "''") & ",*'"
                     ElseIf grdExtCrit.GetData(AnIndex, 0).ToString = "Dept Name" Then
                         ' The chosen name is turned back into its id through mDicDept, which
-                        ' PopulateExtendedCriteria fills. A name that is not a key throws, and the
-                        ' Catch ends the whole build.
-                        mstrTmpFilter = mstrTmpFilter & " LIKE '*" & mDicDept(grdExtCrit.GetData(AnIndex, 2).ToString.Trim) & "*'"
+                        ' PopulateExtendedCriteria fills, and matched comma-bounded as above. A name
+                        ' that is not a key throws, and the Catch ends the whole build.
+                        mstrTmpFilter = mstrTmpFilter & " LIKE '*," & mDicDept(grdExtCrit.GetData(AnIndex, 2).ToString.Trim) & ",*'"
                     ElseIf grdExtCrit.GetData(AnIndex, 0).ToString = "Category Name" Then
-                        mstrTmpFilter = mstrTmpFilter & " LIKE '*" & mDicCat(grdExtCrit.GetData(AnIndex, 2).ToString.Trim) & "*'"
+                        mstrTmpFilter = mstrTmpFilter & " LIKE '*," & mDicCat(grdExtCrit.GetData(AnIndex, 2).ToString.Trim) & ",*'"
                     ElseIf grdExtCrit.GetData(AnIndex, 1).ToString = ">" OrElse grdExtCrit.GetData(AnIndex, 1).ToString = "<" Then
                         ' Only > and < leave the value unquoted, so it compares as a number. Every
                         ' other operator quotes the value.
                         mstrTmpFilter = mstrTmpFilter & " " & grdExtCrit.GetData(AnIndex, 1).ToString & " " & grdExtCrit.GetData(AnIndex, 2).ToString.Trim
                     Else
-                        mstrTmpFilter = mstrTmpFilter & " " & grdExtCrit.GetData(AnIndex, 1).ToString & " '" & grdExtCrit.GetData(AnIndex, 2).ToString.Trim & "'"
+                        mstrTmpFilter = mstrTmpFilter & " " & grdExtCrit.GetData(AnIndex, 1).ToString & " '" & grdExtCrit.GetData(AnIndex, 2).ToString.Trim.Replace("'", "''") & "'"
                     End If
 
                     eCriteria.Add(mstrTmpFilter)

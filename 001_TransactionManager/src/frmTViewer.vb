@@ -235,6 +235,7 @@ Partial Friend Class frmTViewer
   Friend Sub mnuOptions_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuToolsOptions.Click
     Dim frmOpt As New frmOptions
     frmOpt.ShowDialog()
+    frmOpt.Dispose()
   End Sub
 
   Friend Sub mnuView_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewXML.Click, tcmdViewXML.Click, cmnuViewXML.Click
@@ -257,7 +258,7 @@ Partial Friend Class frmTViewer
         If dlgOpenFile.FileName.ToUpper.EndsWith(".GZ") Then
           bytData = DeCompressData(bytData)
         End If
-        mstrXML = System.Text.Encoding.UTF8.GetString(bytData)
+        mstrXML = System.Text.Encoding.UTF8.GetString(bytData).TrimStart(ChrW(&HFEFF))
         LoadTLog("Local TLog: " & dlgOpenFile.FileName)
       End If
     Catch ex As Exception
@@ -440,7 +441,7 @@ Partial Friend Class frmTViewer
             mintEndRow = Math.Min(mintStartRow, grdTrans.Rows.Count - 1)
             mintStartRow = 1
           Else
-            Me.grdTrans.Select(mintStartRow, 0)
+            Me.grdTrans.Select(Math.Min(mintStartRow, grdTrans.Rows.Count - 1), 0)
             ' Declining ends the loop without a match by faking a find.
             blnFound = True
           End If

@@ -148,8 +148,9 @@ Public Class TViewerTests
     <InlineData("1", "", "", "(type='sale'  OR type='network sale' )", 3)>
     <InlineData("2,5", "1", "", "(type='refund'  OR type='refund sale'  OR type='journal') AND (paycode='CASH')", 1)>
     <InlineData("", "", "Dept Id|=|21;Amount|>|5", "(amount > 5 AND deptid LIKE '*,21,*')", 2)>
-    <InlineData("", "2", "Dept Name|=|HOT BEVERAGES;Cashier|LIKE|ob;Register|<>|1", "(paycode='CREDIT') AND (cashier LIKE '*ob*' AND register <> '1' AND deptid LIKE '*12*')", 1)>
-    <InlineData("", "", "Category Id|=|3;Category Name|=|FUEL", "(catid LIKE '*,3,*' AND catid LIKE '*1*')", 1)>
+    <InlineData("", "2", "Dept Name|=|HOT BEVERAGES;Cashier|LIKE|ob;Register|<>|1", "(paycode='CREDIT') AND (cashier LIKE '*ob*' AND register <> '1' AND deptid LIKE '*,12,*')", 1)>
+    <InlineData("", "", "Category Id|=|3;Category Name|=|FUEL", "(catid LIKE '*,3,*' AND catid LIKE '*,1,*')", 1)>
+    <InlineData("", "", "Cashier|=|O'NEIL", "(cashier = 'O''NEIL')", 0)>
     <InlineData("0", "0", "Cashier|=| ;Register||1", "", 6)>
     Public Sub FilterClauses(ByVal strTrans As String, ByVal strSales As String, ByVal strExt As String, ByVal strFilter As String, ByVal intRows As Integer)
         Dim f As frmTViewer = OpenViewer()
