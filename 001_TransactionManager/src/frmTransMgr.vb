@@ -17,6 +17,7 @@ Friend Class frmTransMgr
 	Private mDetailXSLT As System.Xml.XmlDocument = Nothing
 	Private mTransNodeList As System.Xml.XmlNodeList = Nothing
 	Private mTotalTransactionNodes As Integer = 0
+	Private mstrDetailFile As String = ""
     Private mTotalNumOfTrans As Integer = 0
     Private mTransSet() As TransactionSet = Nothing
 
@@ -107,6 +108,11 @@ Friend Class frmTransMgr
             gfrmProgress = Nothing
         End If
 
+        If mstrDetailFile <> "" Then
+            System.IO.File.Delete(mstrDetailFile)
+            System.IO.File.Delete(mstrDetailFile & ".html")
+        End If
+
         ' Clears the global reference to this form.
         gfrmTransMgr = Nothing
     End Sub
@@ -147,7 +153,9 @@ Friend Class frmTransMgr
 					xt.Transform(mTransNodeList.Item(CInt(grdTrans.Rows(row.Index).UserData)), args, swResults)
 				Next
 				xmlstr = swResults.ToString
-				htmlFilePath = System.IO.Path.GetTempFileName & ".html"
+				' One page a window, named after an empty temp file; both are deleted when it closes.
+				If mstrDetailFile = "" Then mstrDetailFile = System.IO.Path.GetTempFileName
+				htmlFilePath = mstrDetailFile & ".html"
 				My.Computer.FileSystem.WriteAllText(htmlFilePath, xmlstr, False)
 				grdTrans.Visible = False
 				brWebBrowser.Navigate(New Uri(htmlFilePath))
@@ -202,6 +210,7 @@ Friend Class frmTransMgr
 
 		Me.Cursor = Cursors.WaitCursor
 
+		Try
 		With grdTrans
 			.BeginUpdate()
 			' Row 0 is kept as the header. All columns are removed because each view builds its
@@ -412,7 +421,7 @@ Friend Class frmTransMgr
 								Else
 									.SetData(NextRow, 3, mTransNodeList.Item(i).SelectSingleNode("trHeader/cashier").Attributes.GetNamedItem("period").InnerText)
 									If mTranType <> "printCashier" Then
-										.SetData(NextRow, 4, mTransNodeList.Item(i).SelectSingleNode("cOpenTime").InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).SelectSingleNode("cOpenTime").InnerText.Substring(11, 8))
+										.SetData(NextRow, 4, mTransNodeList.Item(i).SelectSingleNode(If(mTranType = "closeCashier", "cCloseTime", "cOpenTime")).InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).SelectSingleNode(If(mTranType = "closeCashier", "cCloseTime", "cOpenTime")).InnerText.Substring(11, 8))
 									End If
 									.SetData(NextRow, 5, mTransNodeList.Item(i).SelectSingleNode("trHeader/cashier").Attributes.GetNamedItem("posNum").InnerText)
 								End If
@@ -425,11 +434,14 @@ Friend Class frmTransMgr
 			sbStatusBar.Items.Item("Trans").Text = mTotalTransactionNodes.ToString("#,###")
 			sbStatusBar.Items.Item("Filter").Text = CInt(grdTrans.Rows.Count - 1).ToString("#,##0")
 		End With
+		Finally
 
 		Me.Cursor = Cursors.Default
 
-		' Exceptions raised in the loops above propagate to the caller.
+		' Exceptions raised in the loops above propagate to the caller, after the grid and the
+		' cursor are restored.
 		grdTrans.EndUpdate()
+		End Try
 	End Sub
 
 
@@ -550,7 +562,7 @@ Friend Class frmTransMgr
                 InitProgressForm("Loading TLog File - Please Wait...", "Please wait while TLog File is loading.  Thanks...")
                 gfrmProgress.Status = "Reading TLog: " & dlgOpenFile.FileName
                 gfrmProgress.BarProgress = 20
-                Using fsIn As New System.IO.FileStream(dlgOpenFile.FileName, IO.FileMode.Open)
+                Using fsIn As New System.IO.FileStream(dlgOpenFile.FileName, IO.FileMode.Open, IO.FileAccess.Read)
                     ' The whole file is read into memory. CInt limits its size to the Int32 range.
                     ReDim gifData(CInt(fsIn.Length) - 1)
                     fsIn.Read(gifData, 0, gifData.Length)
@@ -572,7 +584,7 @@ Friend Class frmTransMgr
                 End If
 
                 ' The bytes are decoded as UTF-8 whatever encoding the XML declaration names.
-                mXML = System.Text.Encoding.UTF8.GetString(gifData)
+                mXML = System.Text.Encoding.UTF8.GetString(gifData).TrimStart(ChrW(&HFEFF))
 
                 mTransDoc = New System.Xml.XmlDocument
                 mTransDoc.LoadXml(mXML)
@@ -614,7 +626,7 @@ Friend Class frmTransMgr
 		Dim frmOptions As New frmOptions
 
 		frmOptions.ShowDialog()
-		frmOptions.Close()
+		frmOptions.Dispose()
 	End Sub
 
 	''' <summary>
