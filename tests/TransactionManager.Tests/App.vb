@@ -74,6 +74,28 @@ Public Module App
     End Function
 
     ''' <summary>
+    ''' Runs TransactionManager.exe in a child process, on a display of its own (keys sent there
+    ''' cannot reach this test's program), with a fresh home whose registry holds strValues; strScript
+    ''' is the bash that starts it and drives it with xdotool. It must end with exit code 0 within
+    ''' intSeconds. Returns the values file as the program left it.
+    ''' </summary>
+    Public Function RunAlone(ByVal strHome As String, ByVal strValues As String, ByVal strScript As String, ByVal intSeconds As Integer) As String
+        Dim strValuesFile As String = Path.Combine(strHome, ".mono/registry/CurrentUser/software/ixdara/transaction manager/values.xml")
+        Dim info As New ProcessStartInfo("xvfb-run", "-a bash -c """ & strScript & """") With {.UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)}
+        If Directory.Exists(strHome) Then Directory.Delete(strHome, True)
+        Directory.CreateDirectory(Path.GetDirectoryName(strValuesFile))
+        File.WriteAllText(strValuesFile, strValues)
+        info.EnvironmentVariables("HOME") = strHome
+        info.EnvironmentVariables("MONO_IOMAP") = "all"
+
+        Using program As Process = Process.Start(info)
+            Assert.True(program.WaitForExit(intSeconds * 1000))
+            Assert.Equal(0, program.ExitCode)
+        End Using
+        Return strValuesFile
+    End Function
+
+    ''' <summary>
     ''' Fills the open Log On dialog and clicks Log In; does not wait for the outcome.
     ''' </summary>
     Public Sub SubmitLogOn(ByVal strUser As String, ByVal strPassword As String)

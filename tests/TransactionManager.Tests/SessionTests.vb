@@ -328,20 +328,9 @@ Public Class SessionTests
     <Fact>
     Public Sub ExitSavesThePositionAndEndsTheProgram_AStartRestoresTheBackgroundColour()
         Dim strHome As String = Path.Combine(App.Home, "exit-home")
-        Dim strValues As String = Path.Combine(strHome, ".mono/registry/CurrentUser/software/ixdara/transaction manager/values.xml")
         Dim strScript As String = "mono TransactionManager.exe & p=$!; xdotool search --sync --onlyvisible --name '^Login$' windowfocus --sync key Escape; " &
             "xdotool search --sync --onlyvisible --name 'Transaction Manager$' windowfocus --sync key alt+s x; wait $p"
-        Dim info As New ProcessStartInfo("xvfb-run", "-a bash -c """ & strScript & """") With {.UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)}
-        If Directory.Exists(strHome) Then Directory.Delete(strHome, True)
-        Directory.CreateDirectory(Path.GetDirectoryName(strValues))
-        File.WriteAllText(strValues, "<values><value name=""BackgroundColor"" type=""int"">2</value><value name=""frmMainPos"" type=""string"">60,40,400,300</value></values>")
-        info.EnvironmentVariables("HOME") = strHome
-        info.EnvironmentVariables("MONO_IOMAP") = "all"
-
-        Using program As Process = Process.Start(info)
-            Assert.True(program.WaitForExit(60000))
-            Assert.Equal(0, program.ExitCode)
-        End Using
+        Dim strValues As String = App.RunAlone(strHome, "<values><value name=""BackgroundColor"" type=""int"">2</value><value name=""frmMainPos"" type=""string"">60,40,400,300</value></values>", strScript, 60)
         Assert.True(Directory.Exists(Path.Combine(strHome, "Ixdara/Site Management Tools/Transaction Manager/TLogs")))
         Dim strXml As String = File.ReadAllText(strValues).Replace(vbLf, " ")
         ' The start restored the saved position (no move before Load overwrote it).

@@ -33,21 +33,10 @@ Public Class StartTests
     <Fact>
     Public Sub AFolderThatCannotBeMadeEndsTheStartWithAMessage()
         Dim strHome As String = Path.Combine(App.Home, "bad-path-home")
-        Dim strValues As String = Path.Combine(strHome, ".mono/registry/CurrentUser/software/ixdara/transaction manager/values.xml")
-        Dim strScript As String = "mono TransactionManager.exe & p=$!; timeout 40 xdotool search --sync --onlyvisible --name '^Startup Aborted$' windowfocus --sync key Return; " &
+        Dim strScript As String = "touch $HOME/blocker; mono TransactionManager.exe & p=$!; timeout 40 xdotool search --sync --onlyvisible --name '^Startup Aborted$' windowfocus --sync key Return; " &
             "timeout 20 tail --pid=$p -f /dev/null; r=$?; kill $p 2>/dev/null; exit $r"
-        Dim info As New ProcessStartInfo("xvfb-run", "-a bash -c """ & strScript & """") With {.UseShellExecute = False, .WorkingDirectory = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)}
-        If Directory.Exists(strHome) Then Directory.Delete(strHome, True)
-        Directory.CreateDirectory(Path.GetDirectoryName(strValues))
-        File.WriteAllText(Path.Combine(strHome, "blocker"), "")
-        File.WriteAllText(strValues, "<values><value name=""FilePath"" type=""string"">" & strHome & "/blocker/TLogs/</value></values>")
-        info.EnvironmentVariables("HOME") = strHome
-        info.EnvironmentVariables("MONO_IOMAP") = "all"
 
-        Using program As Process = Process.Start(info)
-            Assert.True(program.WaitForExit(90000))
-            Assert.Equal(0, program.ExitCode)
-        End Using
+        App.RunAlone(strHome, "<values><value name=""FilePath"" type=""string"">" & strHome & "/blocker/TLogs/</value></values>", strScript, 90)
     End Sub
 
 End Class
