@@ -1,4 +1,0 @@
-Partial Class frmTViewer
-    Inherits System.Windows.Forms.Form
-
-End Class
