@@ -131,7 +131,7 @@ Friend Class frmMain
     Friend Sub mnuArcNew_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuArcNew.Click
         ArchiveIt(False)
     End Sub
-    Friend Sub mnudoc_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHelpDoc.Click
+    Friend Sub mnuHelpDoc_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuHelpDoc.Click
         Dim strFullPathHelpFile As String = ""
         Try
             ' The file name is appended directly, so gstrStartupPath must end with a path

@@ -21,7 +21,7 @@ Partial Class frmOptions
 	Friend WithEvents chkForceArchive As System.Windows.Forms.CheckBox
 	Friend WithEvents cmdCancel As System.Windows.Forms.Button
 	Friend WithEvents cmdOK As System.Windows.Forms.Button
-	Friend WithEvents Label0 As System.Windows.Forms.Label
+	Friend WithEvents lblTLogPath As System.Windows.Forms.Label
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.
@@ -31,11 +31,11 @@ Partial Class frmOptions
         Me.chkForceArchive = New System.Windows.Forms.CheckBox
         Me.cmdCancel = New System.Windows.Forms.Button
         Me.cmdOK = New System.Windows.Forms.Button
-        Me.Label0 = New System.Windows.Forms.Label
+        Me.lblTLogPath = New System.Windows.Forms.Label
         Me.txtTlogDirName = New System.Windows.Forms.TextBox
         Me.cmdBrowseTLogPath = New System.Windows.Forms.Button
-        Me.Label1 = New System.Windows.Forms.Label
-        Me.Label2 = New System.Windows.Forms.Label
+        Me.lblAppDataPath = New System.Windows.Forms.Label
+        Me.lblUserDataPath = New System.Windows.Forms.Label
         Me.cmdBrowseUserDataPath = New System.Windows.Forms.Button
         Me.txtUserDirName = New System.Windows.Forms.TextBox
         Me.cmdViewAppDataPath = New System.Windows.Forms.Button
@@ -86,19 +86,19 @@ Partial Class frmOptions
         Me.cmdOK.Text = "OK"
         Me.cmdOK.UseVisualStyleBackColor = False
         '
-        'Label0
+        'lblTLogPath
         '
-        Me.Label0.BackColor = System.Drawing.Color.Transparent
-        Me.Label0.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Label0.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label0.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label0.Location = New System.Drawing.Point(8, 1)
-        Me.Label0.Name = "Label0"
-        Me.Label0.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label0.Size = New System.Drawing.Size(160, 19)
-        Me.Label0.TabIndex = 28
-        Me.Label0.Text = "Transaction Files Storage Path:"
-        Me.Label0.TextAlign = System.Drawing.ContentAlignment.BottomLeft
+        Me.lblTLogPath.BackColor = System.Drawing.Color.Transparent
+        Me.lblTLogPath.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblTLogPath.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTLogPath.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblTLogPath.Location = New System.Drawing.Point(8, 1)
+        Me.lblTLogPath.Name = "lblTLogPath"
+        Me.lblTLogPath.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblTLogPath.Size = New System.Drawing.Size(160, 19)
+        Me.lblTLogPath.TabIndex = 28
+        Me.lblTLogPath.Text = "Transaction Files Storage Path:"
+        Me.lblTLogPath.TextAlign = System.Drawing.ContentAlignment.BottomLeft
         '
         'txtTlogDirName
         '
@@ -124,32 +124,32 @@ Partial Class frmOptions
         Me.cmdBrowseTLogPath.Text = "Browse"
         Me.cmdBrowseTLogPath.UseVisualStyleBackColor = True
         '
-        'Label1
+        'lblAppDataPath
         '
-        Me.Label1.BackColor = System.Drawing.Color.Transparent
-        Me.Label1.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Label1.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label1.Location = New System.Drawing.Point(8, 181)
-        Me.Label1.Name = "Label1"
-        Me.Label1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label1.Size = New System.Drawing.Size(160, 19)
-        Me.Label1.TabIndex = 30
-        Me.Label1.Text = "View Application Data Path:"
+        Me.lblAppDataPath.BackColor = System.Drawing.Color.Transparent
+        Me.lblAppDataPath.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblAppDataPath.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblAppDataPath.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblAppDataPath.Location = New System.Drawing.Point(8, 181)
+        Me.lblAppDataPath.Name = "lblAppDataPath"
+        Me.lblAppDataPath.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblAppDataPath.Size = New System.Drawing.Size(160, 19)
+        Me.lblAppDataPath.TabIndex = 30
+        Me.lblAppDataPath.Text = "View Application Data Path:"
         '
-        'Label2
+        'lblUserDataPath
         '
-        Me.Label2.BackColor = System.Drawing.Color.Transparent
-        Me.Label2.Cursor = System.Windows.Forms.Cursors.Default
-        Me.Label2.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label2.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.Label2.Location = New System.Drawing.Point(8, 84)
-        Me.Label2.Name = "Label2"
-        Me.Label2.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.Label2.Size = New System.Drawing.Size(160, 19)
-        Me.Label2.TabIndex = 31
-        Me.Label2.Text = "User Data Path:"
-        Me.Label2.TextAlign = System.Drawing.ContentAlignment.BottomLeft
+        Me.lblUserDataPath.BackColor = System.Drawing.Color.Transparent
+        Me.lblUserDataPath.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblUserDataPath.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblUserDataPath.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblUserDataPath.Location = New System.Drawing.Point(8, 84)
+        Me.lblUserDataPath.Name = "lblUserDataPath"
+        Me.lblUserDataPath.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblUserDataPath.Size = New System.Drawing.Size(160, 19)
+        Me.lblUserDataPath.TabIndex = 31
+        Me.lblUserDataPath.Text = "User Data Path:"
+        Me.lblUserDataPath.TextAlign = System.Drawing.ContentAlignment.BottomLeft
         '
         'cmdBrowseUserDataPath
         '
@@ -218,14 +218,14 @@ Partial Class frmOptions
         Me.Controls.Add(Me.cmdViewAppDataPath)
         Me.Controls.Add(Me.cmdBrowseUserDataPath)
         Me.Controls.Add(Me.txtUserDirName)
-        Me.Controls.Add(Me.Label2)
-        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.lblUserDataPath)
+        Me.Controls.Add(Me.lblAppDataPath)
         Me.Controls.Add(Me.cmdBrowseTLogPath)
         Me.Controls.Add(Me.txtTlogDirName)
         Me.Controls.Add(Me.chkForceArchive)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.cmdOK)
-        Me.Controls.Add(Me.Label0)
+        Me.Controls.Add(Me.lblTLogPath)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
@@ -244,8 +244,8 @@ Partial Class frmOptions
     End Sub
     Friend WithEvents txtTlogDirName As System.Windows.Forms.TextBox
     Friend WithEvents cmdBrowseTLogPath As System.Windows.Forms.Button
-    Friend WithEvents Label1 As System.Windows.Forms.Label
-    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents lblAppDataPath As System.Windows.Forms.Label
+    Friend WithEvents lblUserDataPath As System.Windows.Forms.Label
     Friend WithEvents cmdBrowseUserDataPath As System.Windows.Forms.Button
     Friend WithEvents txtUserDirName As System.Windows.Forms.TextBox
     Friend WithEvents cmdViewAppDataPath As System.Windows.Forms.Button

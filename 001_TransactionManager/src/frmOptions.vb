@@ -150,7 +150,7 @@ Friend Class frmOptions
             End If
 
             ' Builds the path by plain concatenation, so gstrTLogDataPath must end in a separator.
-            gstrSiteLogsPath = gstrTLogDataPath & "" & MakeCorrectFileName(gstrSite, False) & "\"
+            gstrSiteLogsPath = gstrTLogDataPath & MakeCorrectFileName(gstrSite, False) & "\"
             If Not Directory.Exists(gstrSiteLogsPath) Then
                 Directory.CreateDirectory(gstrSiteLogsPath)
             End If
@@ -206,7 +206,7 @@ Friend Class frmOptions
         Return blnSuccess
     End Function
 
-    Private Sub txtDirName_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtTlogDirName.TextChanged
+    Private Sub txtTlogDirName_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtTlogDirName.TextChanged
         ValidateCmdOK()
     End Sub
 
@@ -237,7 +237,7 @@ Friend Class frmOptions
     ''' is declined) does not start another move. It acts only when the choice differs from the
     ''' saved setting.
     ''' </summary>
-    Private Sub optDataShared_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles optDataShared.Click
+    Private Sub optDataShared_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles optDataShared.Click
         If gblnIsInitializing Then
             Return
         End If

@@ -79,7 +79,7 @@ Friend Class frmTransMgr
             ' "0".
             sbStatusBar.Items.Item("Trans").Text = mTotalTransactionNodes.ToString("#,###")
             ' Row 0 is the fixed header, so the data row count is Rows.Count - 1.
-            sbStatusBar.Items.Item("Filter").Text = CInt(grdTrans.Rows.Count - 1).ToString("#,##0")
+            sbStatusBar.Items.Item("Filter").Text = (grdTrans.Rows.Count - 1).ToString("#,##0")
 
             UpdateGlobalStatusBars()
             GetFormPosition(Me, True)
@@ -118,7 +118,7 @@ Friend Class frmTransMgr
     End Sub
 
 	Private Sub cmdDetail_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdDetail.Click
-		Dim xmlstr As String = ""
+		Dim strHtml As String = ""
 		Dim xt As New System.Xml.Xsl.XslCompiledTransform
 		Dim args As New System.Xml.Xsl.XsltArgumentList
 		Dim swResults As New System.IO.StringWriter
@@ -152,11 +152,11 @@ Friend Class frmTransMgr
 				For Each row As C1.Win.C1FlexGrid.Row In grdTrans.Rows.Selected
 					xt.Transform(mTransNodeList.Item(CInt(grdTrans.Rows(row.Index).UserData)), args, swResults)
 				Next
-				xmlstr = swResults.ToString
+				strHtml = swResults.ToString
 				' One page a window, named after an empty temp file; both are deleted when it closes.
 				If mstrDetailFile = "" Then mstrDetailFile = System.IO.Path.GetTempFileName
 				htmlFilePath = mstrDetailFile & ".html"
-				My.Computer.FileSystem.WriteAllText(htmlFilePath, xmlstr, False)
+				My.Computer.FileSystem.WriteAllText(htmlFilePath, strHtml, False)
 				grdTrans.Visible = False
 				brWebBrowser.Navigate(New Uri(htmlFilePath))
 				brWebBrowser.Visible = True
@@ -206,7 +206,7 @@ Friend Class frmTransMgr
 		Dim mySequenceShift As String = ""
 		Dim mySequenceHour As String = ""
 		Dim NextRow As Integer = 0
-		Dim mTranType As String = ""
+		Dim strTranType As String = ""
 
 		Me.Cursor = Cursors.WaitCursor
 
@@ -290,22 +290,22 @@ Friend Class frmTransMgr
 						Else
 							NextRow = .Rows.Add().Index
 							.Rows(NextRow).UserData = i
-							mTranType = mTransNodeList.Item(i).Name
+							strTranType = mTransNodeList.Item(i).Name
 							.SetData(NextRow, 0, NextRow)
 							.SetData(NextRow, 1, mTransNodeList.Item(i).Name)
-							If mTranType = "startTotals" OrElse mTranType = "endTotals" Then
+							If strTranType = "startTotals" OrElse strTranType = "endTotals" Then
 								.SetData(NextRow, 5, mTransNodeList.Item(i).SelectSingleNode("overallGrand").InnerText & " (Overall Grand Total)")
 							End If
-							If mTranType = "openedTime" Then
+							If strTranType = "openedTime" Then
 								.SetData(NextRow, 3, mTransNodeList.Item(i).InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).InnerText.Substring(11, 8))
 							End If
-							If mTranType = "closedTime" Then
+							If strTranType = "closedTime" Then
 								.SetData(NextRow, 3, mTransNodeList.Item(i).InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).InnerText.Substring(11, 8))
 							End If
-							If mTranType = "openCashier" Then
+							If strTranType = "openCashier" Then
 								.SetData(NextRow, 3, mTransNodeList.Item(i).SelectSingleNode("cOpenTime").InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).SelectSingleNode("cOpenTime").InnerText.Substring(11, 8))
 							End If
-							If mTranType = "closeCashier" Then
+							If strTranType = "closeCashier" Then
 								.SetData(NextRow, 3, mTransNodeList.Item(i).SelectSingleNode("cCloseTime").InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).SelectSingleNode("cCloseTime").InnerText.Substring(11, 8))
 							End If
 						End If
@@ -375,22 +375,22 @@ Friend Class frmTransMgr
 								NextRow = .Rows.Add().Index
 								.Rows(NextRow).UserData = i
 								grdTrans.SetData(NextRow, 0, NextRow)
-								mTranType = mTransNodeList.Item(i).Attributes.GetNamedItem("type").InnerText
-								.SetData(NextRow, 1, mTranType)
-								If mTranType = "refund" OrElse mTranType = "refund sale" OrElse mTranType = "refund network sale" Then
+								strTranType = mTransNodeList.Item(i).Attributes.GetNamedItem("type").InnerText
+								.SetData(NextRow, 1, strTranType)
+								If strTranType = "refund" OrElse strTranType = "refund sale" OrElse strTranType = "refund network sale" Then
 									' "refundb", "refund", "saleb" and "sale" are named styles
 									' that must exist in the grid's StyleInfo.
 									.SetCellStyle(NextRow, 1, "refundb")
 									.SetCellStyle(NextRow, 7, "refund")
 								End If
-								If mTranType = "sale" OrElse mTranType = "network sale" Then
+								If strTranType = "sale" OrElse strTranType = "network sale" Then
 									.SetCellStyle(NextRow, 1, "saleb")
 									.SetCellStyle(NextRow, 7, "sale")
 								End If
 								' Cashier open, close and print events have no ticket header.
 								' Their period and register come from the attributes of
 								' trHeader/cashier instead.
-								If (mTranType <> "openCashier" AndAlso mTranType <> "closeCashier" AndAlso mTranType <> "printCashier") Then
+								If (strTranType <> "openCashier" AndAlso strTranType <> "closeCashier" AndAlso strTranType <> "printCashier") Then
 									If Not mTransNodeList.Item(i).SelectSingleNode("trHeader/trTickNum/trSeq") Is Nothing Then
 										.SetData(NextRow, 2, mTransNodeList.Item(i).SelectSingleNode("trHeader/trTickNum/trSeq").InnerText)
 									End If
@@ -411,17 +411,17 @@ Friend Class frmTransMgr
 									' periodClose and fuelpriceChange carry no register number.
 									' Neither of them, nor nosale or clock, carries a cashier or a
 									' total.
-									If (mTranType <> "periodClose" AndAlso mTranType <> "fuelpriceChange") Then
+									If (strTranType <> "periodClose" AndAlso strTranType <> "fuelpriceChange") Then
 										.SetData(NextRow, 5, mTransNodeList.Item(i).SelectSingleNode("trHeader/trTickNum/posNum").InnerText)
 									End If
-									If (mTranType <> "nosale" AndAlso mTranType <> "periodClose" AndAlso mTranType <> "fuelpriceChange" AndAlso mTranType <> "clock") Then
+									If (strTranType <> "nosale" AndAlso strTranType <> "periodClose" AndAlso strTranType <> "fuelpriceChange" AndAlso strTranType <> "clock") Then
 										.SetData(NextRow, 6, mTransNodeList.Item(i).ChildNodes.Item(0).SelectNodes("cashier").Item(0).InnerText)
 										.SetData(NextRow, 7, mTransNodeList.Item(i).ChildNodes.Item(1).SelectNodes("trCurrTot").Item(0).InnerText)
 									End If
 								Else
 									.SetData(NextRow, 3, mTransNodeList.Item(i).SelectSingleNode("trHeader/cashier").Attributes.GetNamedItem("period").InnerText)
-									If mTranType <> "printCashier" Then
-										.SetData(NextRow, 4, mTransNodeList.Item(i).SelectSingleNode(If(mTranType = "closeCashier", "cCloseTime", "cOpenTime")).InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).SelectSingleNode(If(mTranType = "closeCashier", "cCloseTime", "cOpenTime")).InnerText.Substring(11, 8))
+									If strTranType <> "printCashier" Then
+										.SetData(NextRow, 4, mTransNodeList.Item(i).SelectSingleNode(If(strTranType = "closeCashier", "cCloseTime", "cOpenTime")).InnerText.Substring(0, 10) & "  " & mTransNodeList.Item(i).SelectSingleNode(If(strTranType = "closeCashier", "cCloseTime", "cOpenTime")).InnerText.Substring(11, 8))
 									End If
 									.SetData(NextRow, 5, mTransNodeList.Item(i).SelectSingleNode("trHeader/cashier").Attributes.GetNamedItem("posNum").InnerText)
 								End If
@@ -432,7 +432,7 @@ Friend Class frmTransMgr
 			.AutoSizeCols()
 			.ExtendLastCol = True
 			sbStatusBar.Items.Item("Trans").Text = mTotalTransactionNodes.ToString("#,###")
-			sbStatusBar.Items.Item("Filter").Text = CInt(grdTrans.Rows.Count - 1).ToString("#,##0")
+			sbStatusBar.Items.Item("Filter").Text = (grdTrans.Rows.Count - 1).ToString("#,##0")
 		End With
 		Finally
 
@@ -544,8 +544,8 @@ Friend Class frmTransMgr
 		Me.Close()
 	End Sub
 
-	Friend Sub mnuOpenLoc_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOpenLocal.Click
-		Dim gifData() As Byte = Nothing
+	Friend Sub mnuOpenLocal_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOpenLocal.Click
+		Dim bytData() As Byte = Nothing
 
 		Try
 			Me.Cursor = Cursors.WaitCursor
@@ -564,8 +564,8 @@ Friend Class frmTransMgr
                 gfrmProgress.BarProgress = 20
                 Using fsIn As New System.IO.FileStream(dlgOpenFile.FileName, IO.FileMode.Open, IO.FileAccess.Read)
                     ' The whole file is read into memory. CInt limits its size to the Int32 range.
-                    ReDim gifData(CInt(fsIn.Length) - 1)
-                    fsIn.Read(gifData, 0, gifData.Length)
+                    ReDim bytData(CInt(fsIn.Length) - 1)
+                    fsIn.Read(bytData, 0, bytData.Length)
                     fsIn.Close()
                 End Using
 
@@ -577,14 +577,14 @@ Friend Class frmTransMgr
                 If dlgOpenFile.FileName.ToUpper.EndsWith(".GZ") Then
                     gfrmProgress.Status = "Uncompressing File"
                     gfrmProgress.BarProgress += 20
-                    gifData = DeCompressData(gifData)
+                    bytData = DeCompressData(bytData)
                 Else
                     gfrmProgress.Status = "Loading File"
                     gfrmProgress.BarProgress += 20
                 End If
 
                 ' The bytes are decoded as UTF-8 whatever encoding the XML declaration names.
-                mXML = System.Text.Encoding.UTF8.GetString(gifData).TrimStart(ChrW(&HFEFF))
+                mXML = System.Text.Encoding.UTF8.GetString(bytData).TrimStart(ChrW(&HFEFF))
 
                 mTransDoc = New System.Xml.XmlDocument
                 mTransDoc.LoadXml(mXML)
@@ -608,7 +608,7 @@ Friend Class frmTransMgr
         End Try
     End Sub
 
-    Friend Sub mnuOpenOL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOpenServer.Click
+    Friend Sub mnuOpenServer_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuOpenServer.Click
         Dim dlgTransOpen As frmOpenSapp = New frmOpenSapp
 
         Try

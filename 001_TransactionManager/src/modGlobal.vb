@@ -135,7 +135,7 @@ Module modGlobal
 
         Dim iCnt As Integer = 0
         Dim iPrgVal As Integer = 0
-        Dim supStatus As clsComboItem = Nothing
+        Dim periodItem As clsComboItem = Nothing
 
         Dim strFileCreated As String = ""
         Dim strMessage As String = ""
@@ -172,12 +172,12 @@ Module modGlobal
             iPrgVal = iCnt
 
             For i = 0 To lstPeriod.Count - 1
-                supStatus = DirectCast(lstPeriod.Item(i), clsComboItem)
-                gfrmProgress.Status = "Processing: " & supStatus.Description
+                periodItem = lstPeriod(i)
+                gfrmProgress.Status = "Processing: " & periodItem.Description
                 gfrmProgress.BarProgress = iPrgVal
 
-                strPeriod = supStatus.Index.ToString
-                strName = supStatus.Name
+                strPeriod = periodItem.Index.ToString
+                strName = periodItem.Name
 
                 If ArchiveAll Then
                     Archive(strPeriod, strName)
@@ -545,8 +545,7 @@ Module modGlobal
         Dim txt As New System.Text.StringBuilder
 
         Try
-            If Force Then
-            ElseIf gblnIsInitializing OrElse mblnSizingForm Then
+            If Not Force AndAlso (gblnIsInitializing OrElse mblnSizingForm) Then
                 Exit Sub
             End If
 

@@ -13,7 +13,7 @@ Friend Class TransMgrContext
 
     Friend Sub New()
         Dim objAppRegistry As New clsRegistry
-        Dim objCommonRegistry As New clsRegistry
+        Dim objMachineRegistry As New clsRegistry
         Dim objErrorLogFile As FileInfo = Nothing
 
         Try
@@ -71,11 +71,11 @@ Friend Class TransMgrContext
                 Else
                     ' A second registry object is used so that objAppRegistry stays on
                     ' CurrentUser\DataPath for the copy back.
-                    objCommonRegistry.ClassKey = RegistryHive.LocalMachine
-                    objCommonRegistry.SectionKey = gstrApplicationKey
-                    objCommonRegistry.ValueKey = "DataPath"
-                    If objCommonRegistry.ValueExists Then
-                        .KeyStringValue = objCommonRegistry.KeyStringValue
+                    objMachineRegistry.ClassKey = RegistryHive.LocalMachine
+                    objMachineRegistry.SectionKey = gstrApplicationKey
+                    objMachineRegistry.ValueKey = "DataPath"
+                    If objMachineRegistry.ValueExists Then
+                        .KeyStringValue = objMachineRegistry.KeyStringValue
                         gstrUserDataPath = .KeyStringValue
                     End If
                 End If
@@ -86,11 +86,11 @@ Friend Class TransMgrContext
                     ' value is written back as 0.
                     gblnSharedData = (.KeyIntegerValue = 1)
                 Else
-                    objCommonRegistry.ClassKey = RegistryHive.LocalMachine
-                    objCommonRegistry.SectionKey = gstrApplicationKey
-                    objCommonRegistry.ValueKey = "SharedData"
-                    If objCommonRegistry.ValueExists Then
-                        .KeyIntegerValue = objCommonRegistry.KeyIntegerValue
+                    objMachineRegistry.ClassKey = RegistryHive.LocalMachine
+                    objMachineRegistry.SectionKey = gstrApplicationKey
+                    objMachineRegistry.ValueKey = "SharedData"
+                    If objMachineRegistry.ValueExists Then
+                        .KeyIntegerValue = objMachineRegistry.KeyIntegerValue
                         gblnSharedData = (.KeyIntegerValue = 1)
                     Else
                         gblnSharedData = False
