@@ -43,17 +43,17 @@ Partial Class frmTViewer
 	Friend WithEvents mnuMain As System.Windows.Forms.MenuStrip
 	Friend WithEvents tcmdOpenLocalTLog As System.Windows.Forms.ToolStripButton
 	Friend WithEvents tcmdOpenSappTLog As System.Windows.Forms.ToolStripButton
-	Friend WithEvents _Toolbar1_Button5 As System.Windows.Forms.ToolStripSeparator
+	Friend WithEvents tbToolbarSep2 As System.Windows.Forms.ToolStripSeparator
 	Friend WithEvents tcmdSearch As System.Windows.Forms.ToolStripButton
 	Friend WithEvents tcmdFilter As System.Windows.Forms.ToolStripButton
-	Friend WithEvents _Toolbar1_Button8 As System.Windows.Forms.ToolStripSeparator
+	Friend WithEvents tbToolbarSep3 As System.Windows.Forms.ToolStripSeparator
 	Friend WithEvents tcmdViewGrid As System.Windows.Forms.ToolStripButton
 	Friend WithEvents tcmdViewXML As System.Windows.Forms.ToolStripButton
 	Friend WithEvents tcmdViewDetail As System.Windows.Forms.ToolStripButton
-	Friend WithEvents _Toolbar1_Button12 As System.Windows.Forms.ToolStripSeparator
-	Friend WithEvents tcmdFind As System.Windows.Forms.ToolStripButton
+	Friend WithEvents tbToolbarSep4 As System.Windows.Forms.ToolStripSeparator
+	Friend WithEvents tcmdFindNext As System.Windows.Forms.ToolStripButton
 	Friend WithEvents tcmdGoToTop As System.Windows.Forms.ToolStripButton
-	Friend WithEvents _Toolbar1_Button15 As System.Windows.Forms.ToolStripSeparator
+	Friend WithEvents tbToolbarSep5 As System.Windows.Forms.ToolStripSeparator
 	Friend WithEvents tcmdPrintList As System.Windows.Forms.ToolStripButton
 	Friend WithEvents tbToolbar As System.Windows.Forms.ToolStrip
     Friend WithEvents lstSales As System.Windows.Forms.ListBox
@@ -74,7 +74,7 @@ Partial Class frmTViewer
 	Friend WithEvents txtXML As System.Windows.Forms.TextBox
 	Friend WithEvents cmnuView As System.Windows.Forms.ToolStripMenuItem
 	Friend WithEvents ppDialog As System.Windows.Forms.PrintPreviewDialog
-    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tbToolbarSep1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cmnuViewXML As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmnuViewGrid As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmnuCopy As System.Windows.Forms.ToolStripMenuItem
@@ -87,7 +87,7 @@ Partial Class frmTViewer
     Friend WithEvents mnuFileSep1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuFilePrintNoPreview As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuFilePrintWithPreview As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuFileSep4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cmnuPrintPreview As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmnuViewDetail As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents cmnuViewGotoTop As System.Windows.Forms.ToolStripMenuItem
@@ -117,10 +117,10 @@ Partial Class frmTViewer
     Friend WithEvents mnuExport As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuExportToExcel As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents mnuExportToCSV As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents tcmdPrintPreview2 As System.Windows.Forms.ToolStripButton
-    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tcmdPrintPreview As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuFileSep3 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents mnuPrintPageSetup As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmnuPrintSep1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents cmnuPrintPageSetup As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents C1CommandHolder1 As C1.Win.C1Command.C1CommandHolder
     Friend WithEvents C1Command1 As C1.Win.C1Command.C1Command

@@ -155,14 +155,14 @@ Partial Friend Class frmTViewer
                         ' optional 3 data type. The order in the config file matters. Width uses
                         ' integer division, so 1500 gives 100.
                         .Cols(ColCount).Width = CInt(xColNames(ColCount).Attributes(0).InnerText) \ 15
-                        CType(.Cols(ColCount), RowCol).Style.TextAlign = xColNames(ColCount).Attributes(1).InnerText
-                        CType(.Cols(ColCount), RowCol).Style.Format = xColNames(ColCount).Attributes(2).InnerText
+                        .Cols(ColCount).Style.TextAlign = xColNames(ColCount).Attributes(1).InnerText
+                        .Cols(ColCount).Style.Format = xColNames(ColCount).Attributes(2).InnerText
                         If xColNames(ColCount).Attributes.Count > 3 Then
                             ' Only "Single" changes the data type. Any other value leaves the
                             ' column's type as bound.
                             Select Case xColNames(ColCount).Attributes(3).InnerText
                                 Case "Single"
-                                    CType(.Cols(ColCount), RowCol).DataType = GetType(System.Single)
+                                    .Cols(ColCount).DataType = GetType(System.Single)
                             End Select
                         End If
                         ' Config names map to grid columns by position, not by field name. The
@@ -180,7 +180,7 @@ Partial Friend Class frmTViewer
                 ' Walks down from the last column, hiding every column past the configured count.
                 ColCount = grdTrans.Cols.Count - 1
                 While ColCount >= mintColViewCount
-                    CType(grdTrans.Cols(ColCount), RowCol).Visible = False
+                    grdTrans.Cols(ColCount).Visible = False
                     ColCount -= 1
                 End While
             End If
@@ -244,7 +244,7 @@ Partial Friend Class frmTViewer
         Dim j As Integer = 0
         Dim tempComboStyle As CellStyle
 
-        Dim intFilterfld As Integer
+        Dim intId As Integer
         Dim strFilterfld As String
         Dim ListString As String = ""
         Dim Index As Integer = 0
@@ -269,7 +269,7 @@ Partial Friend Class frmTViewer
                 If (strFilterfld <> "amount" AndAlso strFilterfld <> "duration") Then
                     ' With no grid column of that name, the value list keeps only its starting
                     ' entry.
-                    If grdTrans.Cols.Item(strFilterfld) Is Nothing = False Then
+                    If grdTrans.Cols.Item(strFilterfld) IsNot Nothing Then
                         ' store the icol value in tempStr (colData) within the grid
                         Select Case grdExtCrit.GetData(j, 0).ToString
                             Case "Dept Name"
@@ -292,19 +292,19 @@ Partial Friend Class frmTViewer
                                 Next
                                 colList.Sort()
                                 For Each s In colList
-                                    ListString += "|" + s.ToString()
+                                    ListString += "|" + s
                                 Next
                             Case "Category Id", "Dept Id"
                                 For i = 1 To (grdTrans.Rows.Count - 1)
-                                    Dim multiDeptIdNums() As String = grdTrans.GetData(i, strFilterfld).ToString().Trim().Split(",")
+                                    Dim multiIdNums() As String = grdTrans.GetData(i, strFilterfld).ToString().Trim().Split(",")
                                     'Process DeptIdNums per row
-                                    For Each tempStr In multiDeptIdNums
+                                    For Each tempStr In multiIdNums
                                         If (Not String.IsNullOrEmpty(tempStr)) Then
                                             ' Each piece must be an integer, or CInt throws and
                                             ' the list build stops in the Catch.
-                                            intFilterfld = CInt(tempStr)
-                                            If (Not IntColList.Contains(intFilterfld)) Then
-                                                IntColList.Add(intFilterfld)
+                                            intId = CInt(tempStr)
+                                            If (Not IntColList.Contains(intId)) Then
+                                                IntColList.Add(intId)
                                             End If
                                         End If
                                     Next
@@ -333,7 +333,7 @@ Partial Friend Class frmTViewer
                                 Next
                                 colList.Sort()
                                 For Each s In colList
-                                    ListString += "|" + s.ToString()
+                                    ListString += "|" + s
                                 Next
                             Case Else
                                 For i = 1 To (grdTrans.Rows.Count - 1)
@@ -346,7 +346,7 @@ Partial Friend Class frmTViewer
                                 Next
                                 colList.Sort()
                                 For Each s In colList
-                                    ListString += "|" + s.ToString()
+                                    ListString += "|" + s
                                 Next
                         End Select
                     End If
@@ -375,7 +375,7 @@ Partial Friend Class frmTViewer
 
             ' hide all cols except filter,oper,val
             For i = 3 To (grdExtCrit.Cols.Count - 1)
-                CType(grdExtCrit.Cols(i), RowCol).Visible = False
+                grdExtCrit.Cols(i).Visible = False
             Next
         Catch ex As Exception
             Call ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True, "")

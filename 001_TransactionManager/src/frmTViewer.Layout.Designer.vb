@@ -15,9 +15,9 @@ Partial Class frmTViewer
         Me.mnuFileSep1 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuFilePrintNoPreview = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuFilePrintWithPreview = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuFileSep3 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuPrintPageSetup = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.mnuFileSep4 = New System.Windows.Forms.ToolStripSeparator()
         Me.mnuFileClose = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuEdit = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuEditCopy = New System.Windows.Forms.ToolStripMenuItem()
@@ -43,22 +43,22 @@ Partial Class frmTViewer
         Me.mnuToolsOptions = New System.Windows.Forms.ToolStripMenuItem()
         Me.tbToolbar = New System.Windows.Forms.ToolStrip()
         Me.imlToolbarIcons = New System.Windows.Forms.ImageList(Me.components)
-        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tbToolbarSep1 = New System.Windows.Forms.ToolStripSeparator()
         Me.tcmdOpenLocalTLog = New System.Windows.Forms.ToolStripButton()
         Me.tcmdOpenSappTLog = New System.Windows.Forms.ToolStripButton()
-        Me._Toolbar1_Button5 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tbToolbarSep2 = New System.Windows.Forms.ToolStripSeparator()
         Me.tcmdSearch = New System.Windows.Forms.ToolStripButton()
-        Me.tcmdFind = New System.Windows.Forms.ToolStripButton()
+        Me.tcmdFindNext = New System.Windows.Forms.ToolStripButton()
         Me.tcmdFilter = New System.Windows.Forms.ToolStripButton()
-        Me._Toolbar1_Button8 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tbToolbarSep3 = New System.Windows.Forms.ToolStripSeparator()
         Me.tcmdViewGrid = New System.Windows.Forms.ToolStripButton()
         Me.tcmdViewXML = New System.Windows.Forms.ToolStripButton()
         Me.tcmdViewDetail = New System.Windows.Forms.ToolStripButton()
-        Me._Toolbar1_Button12 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tbToolbarSep4 = New System.Windows.Forms.ToolStripSeparator()
         Me.tcmdGoToTop = New System.Windows.Forms.ToolStripButton()
-        Me._Toolbar1_Button15 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tbToolbarSep5 = New System.Windows.Forms.ToolStripSeparator()
         Me.tcmdPrintList = New System.Windows.Forms.ToolStripButton()
-        Me.tcmdPrintPreview2 = New System.Windows.Forms.ToolStripButton()
+        Me.tcmdPrintPreview = New System.Windows.Forms.ToolStripButton()
         Me.tcmdTest = New System.Windows.Forms.ToolStripButton()
         Me.dlgOpenFile = New System.Windows.Forms.OpenFileDialog()
         Me.lstSales = New System.Windows.Forms.ListBox()
@@ -91,7 +91,7 @@ Partial Class frmTViewer
         Me.cmnuPrint = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmnuPrintNoPreview = New System.Windows.Forms.ToolStripMenuItem()
         Me.cmnuPrintPreview = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmnuPrintSep1 = New System.Windows.Forms.ToolStripSeparator()
         Me.cmnuPrintPageSetup = New System.Windows.Forms.ToolStripMenuItem()
         Me.spltSplitter = New System.Windows.Forms.SplitContainer()
         Me.grdExtCrit = New C1.Win.C1FlexGrid.C1FlexGrid()
@@ -139,7 +139,7 @@ Partial Class frmTViewer
         '
         'mnuFile
         '
-        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFileLocalTLogOpen, Me.mnuFileSiteTLogOpen, Me.mnuFileSep2, Me.mnuFilePrint, Me.ToolStripMenuItem2, Me.mnuFileClose})
+        Me.mnuFile.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFileLocalTLogOpen, Me.mnuFileSiteTLogOpen, Me.mnuFileSep2, Me.mnuFilePrint, Me.mnuFileSep4, Me.mnuFileClose})
         Me.mnuFile.Name = "mnuFile"
         Me.mnuFile.Size = New System.Drawing.Size(37, 20)
         Me.mnuFile.Text = "&File"
@@ -165,7 +165,7 @@ Partial Class frmTViewer
         '
         'mnuFilePrint
         '
-        Me.mnuFilePrint.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFileSep1, Me.mnuFilePrintNoPreview, Me.mnuFilePrintWithPreview, Me.ToolStripMenuItem1, Me.mnuPrintPageSetup})
+        Me.mnuFilePrint.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.mnuFileSep1, Me.mnuFilePrintNoPreview, Me.mnuFilePrintWithPreview, Me.mnuFileSep3, Me.mnuPrintPageSetup})
         Me.mnuFilePrint.Name = "mnuFilePrint"
         Me.mnuFilePrint.Size = New System.Drawing.Size(203, 22)
         Me.mnuFilePrint.Text = "Print"
@@ -189,10 +189,10 @@ Partial Class frmTViewer
         Me.mnuFilePrintWithPreview.Size = New System.Drawing.Size(169, 22)
         Me.mnuFilePrintWithPreview.Text = "Print with P&review"
         '
-        'ToolStripMenuItem1
+        'mnuFileSep3
         '
-        Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
-        Me.ToolStripMenuItem1.Size = New System.Drawing.Size(166, 6)
+        Me.mnuFileSep3.Name = "mnuFileSep3"
+        Me.mnuFileSep3.Size = New System.Drawing.Size(166, 6)
         '
         'mnuPrintPageSetup
         '
@@ -200,10 +200,10 @@ Partial Class frmTViewer
         Me.mnuPrintPageSetup.Size = New System.Drawing.Size(169, 22)
         Me.mnuPrintPageSetup.Text = "Page Setup"
         '
-        'ToolStripMenuItem2
+        'mnuFileSep4
         '
-        Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.Size = New System.Drawing.Size(200, 6)
+        Me.mnuFileSep4.Name = "mnuFileSep4"
+        Me.mnuFileSep4.Size = New System.Drawing.Size(200, 6)
         '
         'mnuFileClose
         '
@@ -359,7 +359,7 @@ Partial Class frmTViewer
         Me.tbToolbar.BackColor = System.Drawing.SystemColors.Control
         Me.tbToolbar.Dock = System.Windows.Forms.DockStyle.None
         Me.tbToolbar.ImageList = Me.imlToolbarIcons
-        Me.tbToolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripSeparator1, Me.tcmdOpenLocalTLog, Me.tcmdOpenSappTLog, Me._Toolbar1_Button5, Me.tcmdSearch, Me.tcmdFind, Me.tcmdFilter, Me._Toolbar1_Button8, Me.tcmdViewGrid, Me.tcmdViewXML, Me.tcmdViewDetail, Me._Toolbar1_Button12, Me.tcmdGoToTop, Me._Toolbar1_Button15, Me.tcmdPrintList, Me.tcmdPrintPreview2, Me.tcmdTest})
+        Me.tbToolbar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tbToolbarSep1, Me.tcmdOpenLocalTLog, Me.tcmdOpenSappTLog, Me.tbToolbarSep2, Me.tcmdSearch, Me.tcmdFindNext, Me.tcmdFilter, Me.tbToolbarSep3, Me.tcmdViewGrid, Me.tcmdViewXML, Me.tcmdViewDetail, Me.tbToolbarSep4, Me.tcmdGoToTop, Me.tbToolbarSep5, Me.tcmdPrintList, Me.tcmdPrintPreview, Me.tcmdTest})
         Me.tbToolbar.Location = New System.Drawing.Point(0, 24)
         Me.tbToolbar.Name = "tbToolbar"
         Me.tbToolbar.Size = New System.Drawing.Size(410, 31)
@@ -387,10 +387,10 @@ Partial Class frmTViewer
         Me.imlToolbarIcons.Images.SetKeyName(15, "")
         Me.imlToolbarIcons.Images.SetKeyName(16, "")
         '
-        'ToolStripSeparator1
+        'tbToolbarSep1
         '
-        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
-        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 31)
+        Me.tbToolbarSep1.Name = "tbToolbarSep1"
+        Me.tbToolbarSep1.Size = New System.Drawing.Size(6, 31)
         '
         'tcmdOpenLocalTLog
         '
@@ -410,11 +410,11 @@ Partial Class frmTViewer
         Me.tcmdOpenSappTLog.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tcmdOpenSappTLog.ToolTipText = "Open Site Controller TLog File"
         '
-        '_Toolbar1_Button5
+        'tbToolbarSep2
         '
-        Me._Toolbar1_Button5.AutoSize = False
-        Me._Toolbar1_Button5.Name = "_Toolbar1_Button5"
-        Me._Toolbar1_Button5.Size = New System.Drawing.Size(24, 22)
+        Me.tbToolbarSep2.AutoSize = False
+        Me.tbToolbarSep2.Name = "tbToolbarSep2"
+        Me.tbToolbarSep2.Size = New System.Drawing.Size(24, 22)
         '
         'tcmdSearch
         '
@@ -425,14 +425,14 @@ Partial Class frmTViewer
         Me.tcmdSearch.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tcmdSearch.ToolTipText = "Search"
         '
-        'tcmdFind
+        'tcmdFindNext
         '
-        Me.tcmdFind.AutoSize = False
-        Me.tcmdFind.ImageIndex = 8
-        Me.tcmdFind.Name = "tcmdFind"
-        Me.tcmdFind.Size = New System.Drawing.Size(24, 22)
-        Me.tcmdFind.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
-        Me.tcmdFind.ToolTipText = "Find Again"
+        Me.tcmdFindNext.AutoSize = False
+        Me.tcmdFindNext.ImageIndex = 8
+        Me.tcmdFindNext.Name = "tcmdFindNext"
+        Me.tcmdFindNext.Size = New System.Drawing.Size(24, 22)
+        Me.tcmdFindNext.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.tcmdFindNext.ToolTipText = "Find Again"
         '
         'tcmdFilter
         '
@@ -443,11 +443,11 @@ Partial Class frmTViewer
         Me.tcmdFilter.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tcmdFilter.ToolTipText = "Apply Filter"
         '
-        '_Toolbar1_Button8
+        'tbToolbarSep3
         '
-        Me._Toolbar1_Button8.AutoSize = False
-        Me._Toolbar1_Button8.Name = "_Toolbar1_Button8"
-        Me._Toolbar1_Button8.Size = New System.Drawing.Size(24, 22)
+        Me.tbToolbarSep3.AutoSize = False
+        Me.tbToolbarSep3.Name = "tbToolbarSep3"
+        Me.tbToolbarSep3.Size = New System.Drawing.Size(24, 22)
         '
         'tcmdViewGrid
         '
@@ -476,11 +476,11 @@ Partial Class frmTViewer
         Me.tcmdViewDetail.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tcmdViewDetail.ToolTipText = "View Details"
         '
-        '_Toolbar1_Button12
+        'tbToolbarSep4
         '
-        Me._Toolbar1_Button12.AutoSize = False
-        Me._Toolbar1_Button12.Name = "_Toolbar1_Button12"
-        Me._Toolbar1_Button12.Size = New System.Drawing.Size(24, 22)
+        Me.tbToolbarSep4.AutoSize = False
+        Me.tbToolbarSep4.Name = "tbToolbarSep4"
+        Me.tbToolbarSep4.Size = New System.Drawing.Size(24, 22)
         '
         'tcmdGoToTop
         '
@@ -491,11 +491,11 @@ Partial Class frmTViewer
         Me.tcmdGoToTop.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tcmdGoToTop.ToolTipText = "Go to Top of List"
         '
-        '_Toolbar1_Button15
+        'tbToolbarSep5
         '
-        Me._Toolbar1_Button15.AutoSize = False
-        Me._Toolbar1_Button15.Name = "_Toolbar1_Button15"
-        Me._Toolbar1_Button15.Size = New System.Drawing.Size(24, 22)
+        Me.tbToolbarSep5.AutoSize = False
+        Me.tbToolbarSep5.Name = "tbToolbarSep5"
+        Me.tbToolbarSep5.Size = New System.Drawing.Size(24, 22)
         '
         'tcmdPrintList
         '
@@ -506,15 +506,15 @@ Partial Class frmTViewer
         Me.tcmdPrintList.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
         Me.tcmdPrintList.ToolTipText = "Print"
         '
-        'tcmdPrintPreview2
+        'tcmdPrintPreview
         '
-        Me.tcmdPrintPreview2.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
-        Me.tcmdPrintPreview2.Image = CType(resources.GetObject("tcmdPrintPreview2.Image"), System.Drawing.Image)
-        Me.tcmdPrintPreview2.ImageTransparentColor = System.Drawing.Color.Magenta
-        Me.tcmdPrintPreview2.Margin = New System.Windows.Forms.Padding(0)
-        Me.tcmdPrintPreview2.Name = "tcmdPrintPreview2"
-        Me.tcmdPrintPreview2.Size = New System.Drawing.Size(23, 31)
-        Me.tcmdPrintPreview2.Text = "Print with Preview"
+        Me.tcmdPrintPreview.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Image
+        Me.tcmdPrintPreview.Image = CType(resources.GetObject("tcmdPrintPreview.Image"), System.Drawing.Image)
+        Me.tcmdPrintPreview.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.tcmdPrintPreview.Margin = New System.Windows.Forms.Padding(0)
+        Me.tcmdPrintPreview.Name = "tcmdPrintPreview"
+        Me.tcmdPrintPreview.Size = New System.Drawing.Size(23, 31)
+        Me.tcmdPrintPreview.Text = "Print with Preview"
         '
         'tcmdTest
         '
@@ -743,7 +743,7 @@ Partial Class frmTViewer
         '
         'cmnuPrint
         '
-        Me.cmnuPrint.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmnuPrintNoPreview, Me.cmnuPrintPreview, Me.ToolStripSeparator2, Me.cmnuPrintPageSetup})
+        Me.cmnuPrint.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmnuPrintNoPreview, Me.cmnuPrintPreview, Me.cmnuPrintSep1, Me.cmnuPrintPageSetup})
         Me.cmnuPrint.Name = "cmnuPrint"
         Me.cmnuPrint.Size = New System.Drawing.Size(117, 22)
         Me.cmnuPrint.Text = "Print..."
@@ -760,10 +760,10 @@ Partial Class frmTViewer
         Me.cmnuPrintPreview.Size = New System.Drawing.Size(169, 22)
         Me.cmnuPrintPreview.Text = "Print with Preview"
         '
-        'ToolStripSeparator2
+        'cmnuPrintSep1
         '
-        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
-        Me.ToolStripSeparator2.Size = New System.Drawing.Size(166, 6)
+        Me.cmnuPrintSep1.Name = "cmnuPrintSep1"
+        Me.cmnuPrintSep1.Size = New System.Drawing.Size(166, 6)
         '
         'cmnuPrintPageSetup
         '

@@ -49,11 +49,11 @@ Partial Friend Class frmTViewer
     ''' Every copy command below passes the same three flags in the same order, and each menu item
     ''' shares its combination with a context menu item.
     ''' </summary>
-    Private Sub cmnuCopyDataAndHeaders_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmnuCopyCellAndHeaders.Click, mnuEditCopyCellHeaders.Click
+    Private Sub cmnuCopyCellAndHeaders_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmnuCopyCellAndHeaders.Click, mnuEditCopyCellHeaders.Click
         CopyToClipboard(True, False, False)
     End Sub
 
-    Private Sub cmnuCopyDataOnly_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmnuCopyCellOnly.Click, mnuEditCopyCellOnly.Click
+    Private Sub cmnuCopyCellOnly_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmnuCopyCellOnly.Click, mnuEditCopyCellOnly.Click
         CopyToClipboard(False, False, False) ' copy data only
     End Sub
 

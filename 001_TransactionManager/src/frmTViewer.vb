@@ -216,7 +216,7 @@ Partial Friend Class frmTViewer
     FindIt()
   End Sub
 
-  Friend Sub mnuEditFindNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFindNext.Click, tcmdFind.Click, cmnuFindNextItem.Click
+  Friend Sub mnuEditFindNext_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuEditFindNext.Click, tcmdFindNext.Click, cmnuFindNextItem.Click
     SearchForString()
   End Sub
 
@@ -238,7 +238,7 @@ Partial Friend Class frmTViewer
     frmOpt.Dispose()
   End Sub
 
-  Friend Sub mnuView_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewXML.Click, tcmdViewXML.Click, cmnuViewXML.Click
+  Friend Sub mnuViewXML_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuViewXML.Click, tcmdViewXML.Click, cmnuViewXML.Click
     ViewXML()
   End Sub
 
@@ -291,7 +291,7 @@ Partial Friend Class frmTViewer
     End Try
   End Sub
 
-  Private Sub mnuFilePrintWithPreview_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFilePrintWithPreview.Click, cmnuPrintPreview.Click, tcmdPrintPreview2.Click
+  Private Sub mnuFilePrintWithPreview_Click(ByVal sender As Object, ByVal e As EventArgs) Handles mnuFilePrintWithPreview.Click, cmnuPrintPreview.Click, tcmdPrintPreview.Click
     Try
       stringToPrint = txtXML.Text
       ppDialog.Document = mPrintDoc
@@ -472,7 +472,7 @@ Partial Friend Class frmTViewer
     mnuEditFind.Visible = True
     mnuEditFindNext.Visible = True
     Me.tcmdSearch.Enabled = True
-    Me.tcmdFind.Enabled = True
+    Me.tcmdFindNext.Enabled = True
     cmnuViewGotoTop.Visible = True
   End Sub
 
@@ -513,7 +513,7 @@ Partial Friend Class frmTViewer
         mnuEditFind.Visible = False
         mnuEditFindNext.Visible = False
         Me.tcmdSearch.Enabled = False
-        Me.tcmdFind.Enabled = False
+        Me.tcmdFindNext.Enabled = False
         cmnuViewGotoTop.Visible = False
 
 
@@ -536,7 +536,7 @@ Partial Friend Class frmTViewer
   Private Sub ViewDetail()
     Dim stringOutputHTML As String = ""
     Dim stringOutputFileName As String = ""
-    Dim filename As String = ""
+    Dim strTransXml As String = ""
     Dim rnItemDetails As System.Xml.XmlNodeList = Nothing
 
     Dim lstRows As New List(Of C1.Win.C1FlexGrid.Row)
@@ -555,8 +555,8 @@ Partial Friend Class frmTViewer
               ' Runs before OuterXml is read, so any change it makes to the node is part of the
               ' transformed detail.
               Call extractImageBinary(rnItemDetails.Item(0))
-              filename = rnItemDetails(0).OuterXml
-              stringOutputHTML = stringOutputHTML & FormatDetailXML("detail.xsl", filename) & "<hr/>"
+              strTransXml = rnItemDetails(0).OuterXml
+              stringOutputHTML = stringOutputHTML & FormatDetailXML("detail.xsl", strTransXml) & "<hr/>"
             End If
           End If
         Next

@@ -194,7 +194,7 @@ Public Class TViewerTests
         Dim f As frmTViewer = OpenViewer()
         Dim current As Func(Of String) = Function() Invoke(Function() f.grdTrans.Row & "," & f.grdTrans.Col)
         Try
-            Post(Sub() f.tcmdFind.PerformClick())
+            Post(Sub() f.tcmdFindNext.PerformClick())
             Assert.StartsWith("No search item specified", AnswerMessage())
             Post(Sub() f.tcmdSearch.PerformClick())
             Dim inp As frmInput = WaitForForm(Of frmInput)()
@@ -207,7 +207,7 @@ Public Class TViewerTests
             Assert.Equal("4,7", current())
             Invoke(Sub() f.cmnuFindNextItem.PerformClick())
             Assert.Equal("6,7", current())
-            Post(Sub() f.tcmdFind.PerformClick())
+            Post(Sub() f.tcmdFindNext.PerformClick())
             Assert.Contains("Start from Beginning?", AnswerMessage(DialogResult.Yes))
             WaitFor(Function() If(current() = "2,7", "", Nothing), "wrapped hit on row 2")
             ' After the wrap the search ends at the last row: past row 6 it asks again
@@ -215,7 +215,7 @@ Public Class TViewerTests
                 Invoke(Sub() f.mnuEditFindNext.PerformClick())
                 Assert.Equal(strHit, current())
             Next
-            Post(Sub() f.tcmdFind.PerformClick())
+            Post(Sub() f.tcmdFindNext.PerformClick())
             Assert.Contains("Start from Beginning?", AnswerMessage(DialogResult.No))
             ' deptname is a hidden column
             Post(Sub() f.cmnuFindThisItem.PerformClick())
@@ -330,7 +330,7 @@ Public Class TViewerTests
     Public Sub PrintWithPreviewAndPageSetupOpenOnTheWindowsDocument()
         Dim f As frmTViewer = OpenViewer()
         Try
-            Post(Sub() f.tcmdPrintPreview2.PerformClick())
+            Post(Sub() f.tcmdPrintPreview.PerformClick())
             Assert.Equal("No printers are installed.", AnswerMessage())
             Dim dlg As PrintPreviewDialog = WaitForForm(Of PrintPreviewDialog)()
             Assert.NotNull(Invoke(Function() dlg.Document))
