@@ -68,7 +68,7 @@ Public Class frmBELTERIXMsgBox
         Me.Refresh()
     End Sub
 
-    Private Sub BELTERIXMsgBox_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmBELTERIXMsgBox_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' The form starts 13 pixels high and the open timer grows it to full height.
         tmrClose.Interval = 5
         tmrOpen.Interval = 5
@@ -79,10 +79,10 @@ Public Class frmBELTERIXMsgBox
 
     Private Sub pnlTitleBar_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pnlTitleBar.MouseDown
         modCommonGlobal.ReleaseCapture()
-        ' &HA1 with 2 is WM_NCLBUTTONDOWN on HTCAPTION, so Windows drags this borderless form as
-        ' if its caption were pressed. ReleaseCapture must come first because the panel holds the
+        ' WM_NCLBUTTONDOWN on HTCAPTION makes Windows drag this borderless form as if its caption
+        ' were pressed. ReleaseCapture must come first because the panel holds the
         ' mouse capture after MouseDown.
-        modCommonGlobal.SendMessage(Me.Handle.ToInt32, &HA1, 2, 0)
+        modCommonGlobal.SendMessage(Me.Handle.ToInt32, WM_NCLBUTTONDOWN, HTCAPTION, 0)
     End Sub
 
     Private Sub pnlTitleBar_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles pnlTitleBar.MouseMove
@@ -131,7 +131,7 @@ Public Class frmBELTERIXMsgBox
 
     Private Sub lblTitle_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseDown
         modCommonGlobal.ReleaseCapture()
-        modCommonGlobal.SendMessage(Me.Handle.ToInt32, &HA1, 2, 0)
+        modCommonGlobal.SendMessage(Me.Handle.ToInt32, WM_NCLBUTTONDOWN, HTCAPTION, 0)
     End Sub
 
     Private Sub lblTitle_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles lblTitle.MouseMove
@@ -140,16 +140,16 @@ Public Class frmBELTERIXMsgBox
 
     Private Sub cmd_MouseEnter(sender As Object, e As EventArgs) Handles cmdOK.MouseEnter, cmdCancel.MouseEnter, cmdYes.MouseEnter, cmdNo.MouseEnter
         Dim cmd As Button = sender
-        cmd.ImageIndex = 2
+        cmd.ImageIndex = gcintImageMouseEnter
     End Sub
     Private Sub cmd_MouseLeave(sender As Object, e As EventArgs) Handles cmdOK.MouseLeave, cmdCancel.MouseLeave, cmdYes.MouseLeave, cmdNo.MouseLeave
         Dim cmd As Button = sender
 
-        ' A focused button keeps its focus image, index 4, rather than the normal index 1.
+        ' A focused button keeps its focus image rather than the normal one.
         If cmd.Focused Then
-            cmd.ImageIndex = 4
+            cmd.ImageIndex = gcintImageFocused
         Else
-            cmd.ImageIndex = 1
+            cmd.ImageIndex = gcintImageEnabled
         End If
 
 
@@ -162,14 +162,14 @@ Public Class frmBELTERIXMsgBox
         tmrClose.Enabled = True
     End Sub
 
-    Private Sub cmdYes_GotFocus(sender As Object, e As EventArgs) Handles cmdOK.GotFocus, cmdCancel.GotFocus, cmdYes.GotFocus, cmdNo.GotFocus
+    Private Sub cmd_GotFocus(sender As Object, e As EventArgs) Handles cmdOK.GotFocus, cmdCancel.GotFocus, cmdYes.GotFocus, cmdNo.GotFocus
         Dim cmd As Button = sender
-        cmd.ImageIndex = 4
+        cmd.ImageIndex = gcintImageFocused
     End Sub
 
-    Private Sub cmdYes_LostFocus(sender As Object, e As EventArgs) Handles cmdOK.LostFocus, cmdCancel.LostFocus, cmdYes.LostFocus, cmdNo.LostFocus
+    Private Sub cmd_LostFocus(sender As Object, e As EventArgs) Handles cmdOK.LostFocus, cmdCancel.LostFocus, cmdYes.LostFocus, cmdNo.LostFocus
         Dim cmd As Button = sender
-        cmd.ImageIndex = 1
+        cmd.ImageIndex = gcintImageEnabled
     End Sub
 
 
