@@ -126,9 +126,9 @@ Public Module modCommonGlobal
     ' Line ending definitions
 
     Public ReadOnly gcstrCrLf As String = Environment.NewLine
-    Public ReadOnly gcstrLf As String = Char.ConvertFromUtf32(10).ToString
+    Public ReadOnly gcstrLf As String = vbLf
     Public ReadOnly gcstr2CrLf As String = Environment.NewLine & Environment.NewLine
-    Public ReadOnly gcstrTab As String = Char.ConvertFromUtf32(9).ToString
+    Public ReadOnly gcstrTab As String = vbTab
 
 
     Public ReadOnly gcstrOpenParen As String = "("
@@ -226,15 +226,15 @@ Public Module modCommonGlobal
     Public Function DisplayMessage(Message As String, Title As String, Optional Butt As MessageBoxButtons = MessageBoxButtons.OK, _
                             Optional Icon As MessageBoxIcon = MessageBoxIcon.Error, Optional Source As IWin32Window = Nothing) As DialogResult
         Dim Result As DialogResult = DialogResult.None
-        Dim frmBELTERIXMsgBox As frmBELTERIXMsgBox
+        Dim msgBox As frmBELTERIXMsgBox
         ' Event applications use their own message form. Other applications use MessageBox, owned
         ' by Source when one is given.
         If gblnIsEventApp = True Then
-            frmBELTERIXMsgBox = New frmBELTERIXMsgBox
-            frmBELTERIXMsgBox.Visible = False
-            frmBELTERIXMsgBox.setMsg(Message, Title, Butt, Icon)
-            Result = frmBELTERIXMsgBox.ShowDialog
-            frmBELTERIXMsgBox.Dispose()
+            msgBox = New frmBELTERIXMsgBox
+            msgBox.Visible = False
+            msgBox.setMsg(Message, Title, Butt, Icon)
+            Result = msgBox.ShowDialog
+            msgBox.Dispose()
         ElseIf Source IsNot Nothing Then
             Result = MessageBox.Show(Source, Message, Title, Butt, Icon)
         Else
@@ -248,15 +248,11 @@ Public Module modCommonGlobal
     ''' change", and gblnSharedData is then left as it was.
     ''' </summary>
     Public Function ProcessShared(OldPath As String, Sharing As Boolean, Family As String, Optional Prompt As Boolean = True) As String
-        Dim sPath As String = ""
         Dim NewPath As String = ""
-        Dim strPath As String = ""
-        Dim Common As New clsRegistry
 
         ' Note: Only ask for confirmation when the value has already been set.
         '       if gblnIsInitializing is true then supress the promnpt
         If Not gblnIsInitializing Then
-            strPath = OldPath
             If Sharing Then
                 If Prompt Then
                     If DisplayMessage("In order to share data, the data folders will be moved from their current location to the 'Public Documents' folder. You can still modify the location afterwards but the new location must be accessible to all users of this system. Do you wish to proceed?", "Attention!",
@@ -267,8 +263,8 @@ Public Module modCommonGlobal
 
                 ' Only the My Documents prefix is swapped for Public Documents. The rest of the
                 ' path is kept.
-                If strPath.Contains(Environment.GetFolderPath(SpecialFolder.MyDocuments)) Then
-                    NewPath = strPath.Replace(Environment.GetFolderPath(SpecialFolder.MyDocuments), Environment.GetFolderPath(SpecialFolder.CommonDocuments))
+                If OldPath.Contains(Environment.GetFolderPath(SpecialFolder.MyDocuments)) Then
+                    NewPath = OldPath.Replace(Environment.GetFolderPath(SpecialFolder.MyDocuments), Environment.GetFolderPath(SpecialFolder.CommonDocuments))
                 Else
                     NewPath = Environment.GetFolderPath(SpecialFolder.CommonDocuments) & "\Ixdara\" & Family & "\" & gstrApplicationName & "\"
                 End If
@@ -286,16 +282,15 @@ Public Module modCommonGlobal
                 End If
 
                 ' Mono has no Public Documents folder: "" is in every path and Replace rejects it.
-                If Environment.GetFolderPath(SpecialFolder.CommonDocuments) <> "" AndAlso strPath.Contains(Environment.GetFolderPath(SpecialFolder.CommonDocuments)) Then
-                    NewPath = strPath.Replace(Environment.GetFolderPath(SpecialFolder.CommonDocuments), Environment.GetFolderPath(SpecialFolder.MyDocuments))
+                If Environment.GetFolderPath(SpecialFolder.CommonDocuments) <> "" AndAlso OldPath.Contains(Environment.GetFolderPath(SpecialFolder.CommonDocuments)) Then
+                    NewPath = OldPath.Replace(Environment.GetFolderPath(SpecialFolder.CommonDocuments), Environment.GetFolderPath(SpecialFolder.MyDocuments))
                 Else
                     NewPath = Environment.GetFolderPath(SpecialFolder.MyDocuments) & "\Ixdara\" & Family & "\" & gstrApplicationName & "\"
                 End If
                 gblnSharedData = False
             End If
         End If
-        sPath = NewPath
-        Return sPath
+        Return NewPath
     End Function
 
     ''' <summary>
@@ -306,7 +301,7 @@ Public Module modCommonGlobal
 
         Dim tmpSTR As String = ""
         Dim Common As New clsRegistry
-        Dim Common2 As New clsRegistry
+        Dim MachineCommon As New clsRegistry
 
 
         Dim intCount As Integer
@@ -315,8 +310,8 @@ Public Module modCommonGlobal
         Try
             ReDim strKeys(-1)
 
-            Common2.ClassKey = Microsoft.Win32.RegistryHive.LocalMachine
-            Common2.SectionKey = gstrCommonKey
+            MachineCommon.ClassKey = Microsoft.Win32.RegistryHive.LocalMachine
+            MachineCommon.SectionKey = gstrCommonKey
 
             Common.ClassKey = Microsoft.Win32.RegistryHive.CurrentUser
             Common.SectionKey = gstrCommonKey
@@ -339,29 +334,29 @@ Public Module modCommonGlobal
 
             ' Values from LocalMachine take priority. The INI file is read only when that key is
             ' absent.
-            If Common2.KeyExists Then
-                Common2.ValueKey = "Username"
+            If MachineCommon.KeyExists Then
+                MachineCommon.ValueKey = "Username"
                 Common.ValueKey = "Username"
-                Common.KeyStringValue = Common2.KeyStringValue
+                Common.KeyStringValue = MachineCommon.KeyStringValue
 
 
                 'get them from LocalMachine
-                Common2.ValueKey = "LastIP"
+                MachineCommon.ValueKey = "LastIP"
                 Common.ValueKey = "LastIP"
-                Common.KeyStringValue = Common2.KeyStringValue
+                Common.KeyStringValue = MachineCommon.KeyStringValue
 
-                Common2.ValueKey = "MSPWCPath"
+                MachineCommon.ValueKey = "MSPWCPath"
                 Common.ValueKey = "MSPWCPath"
-                Common.KeyStringValue = Common2.KeyStringValue
+                Common.KeyStringValue = MachineCommon.KeyStringValue
 
-                Common2.SectionKey = gstrCommonKey & "\IPList"
+                MachineCommon.SectionKey = gstrCommonKey & "\IPList"
                 Common.SectionKey = gstrCommonKey & "\IPList"
-                Common2.EnumerateValues(strKeys, intKeyCount)
+                MachineCommon.EnumerateValues(strKeys, intKeyCount)
                 For intCount = 0 To intKeyCount - 1
 
                     Common.ValueKey = strKeys(intCount)
-                    Common2.ValueKey = strKeys(intCount)
-                    Common.KeyStringValue = Common2.KeyStringValue
+                    MachineCommon.ValueKey = strKeys(intCount)
+                    Common.KeyStringValue = MachineCommon.KeyStringValue
                 Next intCount
             Else
 
@@ -804,13 +799,13 @@ Public Module modCommonGlobal
     Public Function FilterText(ByVal StringToCorrect As String) As String
         ' Space, backslash, * : ? " < > | and comma become "_". For example, "A B:C" becomes
         ' "A_B_C".
-        Return StringToCorrect.Replace(" ", "_").Replace(gcstrBackSlash, "_").Replace("*", "_").Replace(":", "_").Replace("?", "_").Replace(Char.ConvertFromUtf32(34), "_").Replace("<", "_").Replace(">", "_").Replace("|", "_").Replace(",", "_")
+        Return StringToCorrect.Replace(" ", "_").Replace(gcstrBackSlash, "_").Replace("*", "_").Replace(":", "_").Replace("?", "_").Replace("""", "_").Replace("<", "_").Replace(">", "_").Replace("|", "_").Replace(",", "_")
 
     End Function
 
     Public Function MakeCorrectFileName(ByVal FileName As String, Optional ByVal isDir As Boolean = False) As String
         Dim chars As Char()
-        Dim str As Char
+        Dim invalidChar As Char
         Dim retFileName As String = ""
 
         retFileName = FileName
@@ -823,8 +818,8 @@ Public Module modCommonGlobal
 
         End If
 
-        For Each str In chars
-            retFileName = retFileName.Replace(str.ToString, "_")
+        For Each invalidChar In chars
+            retFileName = retFileName.Replace(invalidChar.ToString, "_")
         Next
 
         Return retFileName
@@ -910,15 +905,13 @@ Public Module modCommonGlobal
     Public Function ReadINI(ByVal filename As String, ByVal lpAppName As String, ByVal lpKeyName As String) As String
         Dim data As String = ""
         ' The 100-space buffer limits returned values to 99 characters.
-        Dim temp As String = New String(Chr(32), 100) 'Need at least 4
+        Dim temp As String = New String(" "c, 100) 'Need at least 4
         'characters to pass
         Dim retval As Integer = 0
         Dim rv As String = "" 'Trimmed version of Data
-        Dim ErrString As String = ""
-        ErrString = gcstrUnknown
 
         'Call API function passing it all the data
-        retval = GetPrivateProfileString(lpAppName, lpKeyName, ErrString, temp,
+        retval = GetPrivateProfileString(lpAppName, lpKeyName, gcstrUnknown, temp,
         temp.Length, filename)
 
         'If data was returned, trim it and check whether it's the value
@@ -1009,8 +1002,8 @@ Public Module modCommonGlobal
         Dim exTopType As String = ""
         Dim strInnerExType As String = ""
         Dim blnURIExist As Boolean = False
-        Dim blnbIsFault As Boolean = False
-        Dim forbiddens As String = Char.ConvertFromUtf32(32).ToString & Char.ConvertFromUtf32(10).ToString & Char.ConvertFromUtf32(13).ToString
+        Dim blnIsFault As Boolean = False
+        Dim lineNumberEnds As String = " " & vbLf & vbCr
         Dim xmlex As XmlException = Nothing
         Dim Xslex As System.Xml.Xsl.XsltException = Nothing
         Dim exLogFile As String = ""
@@ -1039,7 +1032,7 @@ Public Module modCommonGlobal
                         stkTrcStr = xmlex.StackTrace
                     Case TypeOf exTop Is FaultException
                         Dim faultex As FaultException = DirectCast(exCur, FaultException)
-                        blnbIsFault = True
+                        blnIsFault = True
                         exType = "Server Fault"
                         srcURI = faultex.FaultString
                         OtherInfo = faultex.Message
@@ -1061,11 +1054,11 @@ Public Module modCommonGlobal
                         lineIndexStart = stkTrcStr.IndexOf(":line", lineIndexStart)
                         If lineIndexStart >= 0 Then
                             lineIndexStart += 6
-                            lineIndexEnd = stkTrcStr.IndexOfAny(forbiddens.ToCharArray, lineIndexStart)
+                            lineIndexEnd = stkTrcStr.IndexOfAny(lineNumberEnds.ToCharArray, lineIndexStart)
                             If lineIndexEnd < 0 Then
                                 lnnum = stkTrcStr.Substring(lineIndexStart)
                             Else
-                                lnnum = (stkTrcStr.Substring(lineIndexStart, lineIndexEnd - lineIndexStart))
+                                lnnum = stkTrcStr.Substring(lineIndexStart, lineIndexEnd - lineIndexStart)
                             End If
                         End If
                         srcURI = exCur.Source
@@ -1149,7 +1142,7 @@ Public Module modCommonGlobal
                             .lblLineNumber.Text = lnnum
                             .lblLineNumber.Visible = True
                             .lbllblLineNumber.Visible = True
-                            If blnbIsFault = True Then
+                            If blnIsFault = True Then
                                 .lbllblLineNumber.Text = "Fault Code"
                             End If
                         Else
@@ -1204,7 +1197,7 @@ Public Module modCommonGlobal
                             .txtSource.Text = srcURI
                             .txtSource.Visible = True
                             .lbllblSource.Visible = True
-                            If blnbIsFault = True Then
+                            If blnIsFault = True Then
                                 .lbllblSource.Text = "Fault String"
                             End If
                         Else
@@ -1253,9 +1246,9 @@ Public Module modCommonGlobal
     Public Sub CheckForFault(vDom As XmlDocument)
         Dim fNode As XmlNode = Nothing
         Dim faultNodeList As XmlNodeList = Nothing
-        Dim f2Node As XmlNode = Nothing
-        Dim fault2List As XmlNodeList = Nothing
-        Dim VFInsmgr As XmlNamespaceManager = Nothing
+        Dim detailNode As XmlNode = Nothing
+        Dim detailList As XmlNodeList = Nothing
+        Dim faultNsmgr As XmlNamespaceManager = Nothing
         Dim faultCode As String = ""
         Dim faultSTR As String = ""
         Dim detLine As String = ""
@@ -1269,14 +1262,14 @@ Public Module modCommonGlobal
 
         ' Both prefixes map to the same namespace URI, so XPath written with either prefix finds
         ' the fault nodes.
-        VFInsmgr = New XmlNamespaceManager(vDom.NameTable)
-        VFInsmgr.AddNamespace("BELTERIX", "urn:belterix-sapphire:np.domain.2001-07-01")
-        VFInsmgr.AddNamespace("e", "urn:belterix-sapphire:np.domain.2001-07-01")
+        faultNsmgr = New XmlNamespaceManager(vDom.NameTable)
+        faultNsmgr.AddNamespace("BELTERIX", "urn:belterix-sapphire:np.domain.2001-07-01")
+        faultNsmgr.AddNamespace("e", "urn:belterix-sapphire:np.domain.2001-07-01")
 
         'see if we ahve a Fault:Fault
-        If vDom.SelectSingleNode("//BELTERIX:Fault", VFInsmgr) IsNot Nothing Then
+        If vDom.SelectSingleNode("//BELTERIX:Fault", faultNsmgr) IsNot Nothing Then
 
-            faultNodeList = vDom.SelectNodes("/*/BELTERIX:Fault/*", VFInsmgr)
+            faultNodeList = vDom.SelectNodes("/*/BELTERIX:Fault/*", faultNsmgr)
 
             For Each fNode In faultNodeList
                 Select Case fNode.Name
@@ -1285,22 +1278,22 @@ Public Module modCommonGlobal
                     Case "faultString"
                         faultSTR = fNode.InnerText
 
-                        f2Node = fNode
+                        detailNode = fNode
                         ' The leading // searches from the document root, not from the faultString
                         ' node. Only message, linenumber and columnnumber children (compared
                         ' case-insensitively) are collected.
-                        fault2List = f2Node.SelectNodes("//detail/*/*", VFInsmgr)
-                        For Each f2Node In fault2List
+                        detailList = detailNode.SelectNodes("//detail/*/*", faultNsmgr)
+                        For Each detailNode In detailList
                             If Not String.IsNullOrEmpty(detLine) Then detLine = detLine & gcstrCrLf
-                            Select Case f2Node.LocalName.ToLower
+                            Select Case detailNode.LocalName.ToLower
                                 Case "message"
-                                    detLine = detLine & f2Node.InnerText
+                                    detLine = detLine & detailNode.InnerText
                                 Case "linenumber"
-                                    detLine = detLine & f2Node.LocalName & ": " & f2Node.InnerText
+                                    detLine = detLine & detailNode.LocalName & ": " & detailNode.InnerText
                                 Case "columnnumber"
-                                    detLine = detLine & f2Node.LocalName & ": " & f2Node.InnerText
+                                    detLine = detLine & detailNode.LocalName & ": " & detailNode.InnerText
                             End Select
-                        Next f2Node
+                        Next detailNode
                         ' the FaultException is thrown when the function is returned back to this side so set it up now
                         ' but don't throw it here.
                     Case Else
