@@ -170,7 +170,7 @@ Friend Class PDKComm
         Get
             Dim retVal As String = ""
             If Not webResp Is Nothing Then
-                retVal = CType(webResp.StatusDescription, String)
+                retVal = webResp.StatusDescription
             End If
             Return retVal
         End Get

@@ -17,7 +17,7 @@ Public Class clsHTTPConnection
     Private mSSL As Boolean = True
     Private mCookie As String = ""
     Private mCGIApp As String = ""
-    Private mBase As String = ""
+    Private mSiteIP As String = ""
     Private mPort As String = ""
     Private mUser As String = ""
     Private mPasswd As String = ""
@@ -28,7 +28,7 @@ Public Class clsHTTPConnection
         mCgiBin = "cgi-bin"
         mSSL = True
         mCookie = ""
-        mBase = ""
+        mSiteIP = ""
         mPort = ""
         mUser = ""
         mPasswd = ""
@@ -99,10 +99,10 @@ Public Class clsHTTPConnection
 
     Public Property SiteIP() As String
         Get
-            Return mBase
+            Return mSiteIP
         End Get
         Set(ByVal value As String)
-            mBase = value
+            mSiteIP = value
         End Set
     End Property
     Public Property User() As String
@@ -144,12 +144,12 @@ Public Class clsHTTPConnection
         Else
             rtnSTR = "http://"
         End If
-        rtnSTR = rtnSTR & mBase
+        rtnSTR = rtnSTR & mSiteIP
         'the : is only required if a port is entered.
-        If ((Not (String.IsNullOrEmpty(mPort)))) Then
+        If Not String.IsNullOrEmpty(mPort) Then
             rtnSTR = rtnSTR & ":" & mPort
         End If
-        If ((Not (String.IsNullOrEmpty(mCgiBin)))) Then
+        If Not String.IsNullOrEmpty(mCgiBin) Then
             rtnSTR = rtnSTR & "/" & mCgiBin
         End If
         rtnSTR = rtnSTR & "/" & mCGIApp
@@ -160,7 +160,7 @@ Public Class clsHTTPConnection
     ''' Callers catch this MissingFieldException and tell the user to log out and back in.
     ''' </summary>
     Private Sub TestRequiredValues()
-        If Me.mBase = "" Then
+        If Me.mSiteIP = "" Then
             Throw New MissingFieldException("No IP or domain name defined")
         End If
         If Me.mCGIApp = "" Then
@@ -357,7 +357,7 @@ Public Class clsHTTPConnection
         Try
             'test if file are on site controller
             str2Response = ""
-            If mBase = "" Then
+            If mSiteIP = "" Then
                 modCommonGlobal.DisplayMessage("Error Loading Configuration Document: No IP or domain name defined", "Load Error", MessageBoxButtons.OK, MessageBoxIcon.Hand, Nothing)
             Else
                 mCGIApp = ""
@@ -575,7 +575,7 @@ Public Class clsHTTPConnection
             queryString = BuildQueryString()
             ' Appends "cmd=u" plus commandName only when no cmd is set. "Maintenance&dataset=Item"
             ' thus yields "cmd=uMaintenance&dataset=Item", which adds a dataset parameter.
-            If (Not (queryString.Contains("cmd="))) Then
+            If Not queryString.Contains("cmd=") Then
                 queryString = queryString & "&cmd=u" & commandName
             End If
             rtnURL = rtnURL & "?" & queryString
@@ -607,8 +607,8 @@ Public Class clsHTTPConnection
                     If nodeList.Count Mod 10000 <> 0 Then no_plus += 1
                     Dim numnodes As Integer
                     Dim j As Integer
-                    Dim mStringWriter As System.IO.StringWriter
-                    Dim mXmlTextWriter As System.Xml.XmlTextWriter
+                    Dim stringWriter As System.IO.StringWriter
+                    Dim xmlTextWriter As System.Xml.XmlTextWriter
                     Dim xmlstring As String
 
                     For iter = 0 To no_plus - 1
@@ -631,12 +631,12 @@ Public Class clsHTTPConnection
                             nodeList.RemoveAt(0)
                         Next
 
-                        mStringWriter = New System.IO.StringWriter()
-                        mXmlTextWriter = New System.Xml.XmlTextWriter(mStringWriter)
+                        stringWriter = New System.IO.StringWriter()
+                        xmlTextWriter = New System.Xml.XmlTextWriter(stringWriter)
                         ' Only the PLU parent element is written, not the whole document.
-                        plusnode.WriteTo(mXmlTextWriter)
+                        plusnode.WriteTo(xmlTextWriter)
 
-                        xmlstring = mStringWriter.ToString()
+                        xmlstring = stringWriter.ToString()
 
                         ' All batches reuse one PDKComm and one URL. If CheckForFault throws,
                         ' later batches are not sent.
@@ -648,11 +648,11 @@ Public Class clsHTTPConnection
                     Next
 
                 Else
-                    Dim mStringWriter = New System.IO.StringWriter()
-                    Dim mXmlTextWriter = New System.Xml.XmlTextWriter(mStringWriter)
-                    tempDom.WriteTo(mXmlTextWriter)
+                    Dim stringWriter = New System.IO.StringWriter()
+                    Dim xmlTextWriter = New System.Xml.XmlTextWriter(stringWriter)
+                    tempDom.WriteTo(xmlTextWriter)
 
-                    Dim xmlstring As String = mStringWriter.ToString()
+                    Dim xmlstring As String = stringWriter.ToString()
                     mHttp.send(rtnURL, "POST", xmlstring)
                     mDom = mHttp.responseDOM
 
@@ -712,12 +712,12 @@ Public Class clsHTTPConnection
                     ' final post.
                     If i Mod 10000 = 0 Then
 
-                        Dim mStringWriter = New System.IO.StringWriter()
-                        Dim mXmlTextWriter = New System.Xml.XmlTextWriter(mStringWriter)
-                        doc.WriteTo(mXmlTextWriter)
+                        Dim stringWriter = New System.IO.StringWriter()
+                        Dim xmlTextWriter = New System.Xml.XmlTextWriter(stringWriter)
+                        doc.WriteTo(xmlTextWriter)
 
-                        queryString = mStringWriter.ToString()
-                        mHttp.send(rtnURL, "POST", queryString)
+                        Dim xmlstring As String = stringWriter.ToString()
+                        mHttp.send(rtnURL, "POST", xmlstring)
                         mDom = mHttp.responseDOM
                         TestResponseStatus()
                         modCommonGlobal.CheckForFault(mDom)
@@ -743,11 +743,11 @@ Public Class clsHTTPConnection
 
                 ' The final post sends the items left over, if any.
                 If no_items Mod 10000 <> 0 Then
-                    Dim mStringWriter3 = New System.IO.StringWriter()
-                    Dim mXmlTextWriter3 = New System.Xml.XmlTextWriter(mStringWriter3)
-                    doc.WriteTo(mXmlTextWriter3)
-                    queryString = mStringWriter3.ToString()
-                    mHttp.send(rtnURL, "POST", queryString)
+                    Dim stringWriter = New System.IO.StringWriter()
+                    Dim xmlTextWriter = New System.Xml.XmlTextWriter(stringWriter)
+                    doc.WriteTo(xmlTextWriter)
+                    Dim xmlstring As String = stringWriter.ToString()
+                    mHttp.send(rtnURL, "POST", xmlstring)
                     mDom = mHttp.responseDOM
                     TestResponseStatus()
                     modCommonGlobal.CheckForFault(mDom)
@@ -755,13 +755,13 @@ Public Class clsHTTPConnection
 
             Else
                 'tempDom is the Dom loaded from the provided file path. it has a body, not the actual file.
-                Dim mStringWriter = New System.IO.StringWriter()
-                Dim mXmlTextWriter = New System.Xml.XmlTextWriter(mStringWriter)
-                tempDom.WriteTo(mXmlTextWriter)
+                Dim stringWriter = New System.IO.StringWriter()
+                Dim xmlTextWriter = New System.Xml.XmlTextWriter(stringWriter)
+                tempDom.WriteTo(xmlTextWriter)
                 'dom not subset. the actual file is uploaded
-                queryString = mStringWriter.ToString()
+                Dim xmlstring As String = stringWriter.ToString()
 
-                mHttp.send(rtnURL, "POST", queryString)
+                mHttp.send(rtnURL, "POST", xmlstring)
                 mDom = mHttp.responseDOM
 
                 TestResponseStatus()

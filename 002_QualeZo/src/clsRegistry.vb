@@ -121,7 +121,7 @@ Public Class clsRegistry
 
             If Not clsKeySection Is Nothing Then
                 If Not mstrValueKey Is Nothing Then
-                    clsKeySection.SetValue(mstrValueKey, CType(Value, Object))
+                    clsKeySection.SetValue(mstrValueKey, Value)
                     clsKeySection.Close()
                 End If
             End If
@@ -191,7 +191,7 @@ Public Class clsRegistry
 
             If Not clsKeySection Is Nothing Then
                 If Not mstrValueKey Is Nothing Then
-                    clsKeySection.SetValue(mstrValueKey, CType(Value, Object))
+                    clsKeySection.SetValue(mstrValueKey, Value)
                 End If
 
                 clsKeySection.Close()
@@ -219,8 +219,7 @@ Public Class clsRegistry
                 If clsKeySection Is Nothing OrElse clsKeySection.GetValue(mstrValueKey) Is Nothing Then
                     Return Nothing
                 Else
-                    Dim strA() As String = (CType(clsKeySection.GetValue(mstrValueKey), String()))
-                    Return strA
+                    Return CType(clsKeySection.GetValue(mstrValueKey), String())
                 End If
             Finally
                 If Not clsKeySection Is Nothing Then clsKeySection.Close()
@@ -242,7 +241,7 @@ Public Class clsRegistry
 
             If Not clsKeySection Is Nothing Then
                 If Not mstrValueKey Is Nothing Then
-                    clsKeySection.SetValue(mstrValueKey, CType(Value, Object), RegistryValueKind.MultiString)
+                    clsKeySection.SetValue(mstrValueKey, Value, RegistryValueKind.MultiString)
                 End If
 
                 clsKeySection.Close()
