@@ -249,9 +249,8 @@ Partial Public Class frmAbout
             Return True
 
         Catch ex As Exception
-            Dim blnReturn As Boolean = False
             ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True, "")
-            Return blnReturn
+            Return False
         Finally
 
             xnodes = Nothing
@@ -274,18 +273,12 @@ Partial Public Class frmAbout
     ''' </summary>
     Private Function ParseDateTime(ByVal oldDateTime As String) As String
 
-        Dim strReturn As String = ""
         ' Takes the first 10 characters as the date and the 8 after the T as the time. For
         ' example, "2010-05-19T10:21:44.911-05:00" gives "2010-05-19 - 10:21:44". Input shorter
         ' than 19 characters throws, and the caller's handler catches it.
         Dim strDate As String = String.Format(oldDateTime.Substring(0, 10), "MM/dd/yyyy")
-        Dim strTime As String = ""
 
-        strTime = oldDateTime.Substring(11, 8)
-
-        strReturn = strDate & " - " & strTime
-
-        Return strReturn
+        Return strDate & " - " & oldDateTime.Substring(11, 8)
 
     End Function
 

@@ -24,12 +24,8 @@ Partial Class frmChgPsw
     Public WithEvents txtNewPwd As System.Windows.Forms.TextBox
     Public WithEvents txtPwd As System.Windows.Forms.TextBox
     Public WithEvents lblUserName As System.Windows.Forms.Label
-#Disable Warning BC40000 ' Type or member is obsolete
-    Public WithEvents lbl1 As System.Windows.Forms.Label
-#Enable Warning BC40000 ' Type or member is obsolete
-#Disable Warning BC40000 ' Type or member is obsolete
+    Public WithEvents lblUser As System.Windows.Forms.Label
     Public WithEvents imgGears As System.Windows.Forms.PictureBox
-#Enable Warning BC40000 ' Type or member is obsolete
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.
@@ -42,7 +38,7 @@ Partial Class frmChgPsw
         Me.txtNewPwd = New System.Windows.Forms.TextBox()
         Me.txtPwd = New System.Windows.Forms.TextBox()
         Me.lblUserName = New System.Windows.Forms.Label()
-        Me.lbl1 = New System.Windows.Forms.Label()
+        Me.lblUser = New System.Windows.Forms.Label()
         Me.imgGears = New System.Windows.Forms.PictureBox()
         Me.lblMessage = New System.Windows.Forms.Label()
         CType(Me.imgGears, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -151,18 +147,18 @@ Partial Class frmChgPsw
         Me.lblUserName.Size = New System.Drawing.Size(281, 17)
         Me.lblUserName.TabIndex = 10
         '
-        'lbl1
+        'lblUser
         '
-        Me.lbl1.BackColor = System.Drawing.Color.Transparent
-        Me.lbl1.Cursor = System.Windows.Forms.Cursors.Default
-        Me.lbl1.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lbl1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.lbl1.Location = New System.Drawing.Point(8, 48)
-        Me.lbl1.Name = "lbl1"
-        Me.lbl1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.lbl1.Size = New System.Drawing.Size(33, 17)
-        Me.lbl1.TabIndex = 9
-        Me.lbl1.Text = "User:"
+        Me.lblUser.BackColor = System.Drawing.Color.Transparent
+        Me.lblUser.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblUser.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblUser.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblUser.Location = New System.Drawing.Point(8, 48)
+        Me.lblUser.Name = "lblUser"
+        Me.lblUser.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblUser.Size = New System.Drawing.Size(33, 17)
+        Me.lblUser.TabIndex = 9
+        Me.lblUser.Text = "User:"
         '
         'imgGears
         '
@@ -204,7 +200,7 @@ Partial Class frmChgPsw
         Me.Controls.Add(Me.txtPwd)
         Me.Controls.Add(Me.lblMessage)
         Me.Controls.Add(Me.lblUserName)
-        Me.Controls.Add(Me.lbl1)
+        Me.Controls.Add(Me.lblUser)
         Me.Controls.Add(Me.imgGears)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -223,8 +219,6 @@ Partial Class frmChgPsw
         Me.PerformLayout()
 
     End Sub
-#Disable Warning BC40000 ' Type or member is obsolete
     Public WithEvents lblMessage As System.Windows.Forms.Label
-#Enable Warning BC40000 ' Type or member is obsolete
 #End Region 
 End Class

@@ -39,7 +39,6 @@ Public Class frmChgPsw
         '	</user>
         '</domain:passwdConfig>
 
-        Dim strXml As String = ""
         Dim xmlPI As XmlProcessingInstruction = Nothing
         Dim xmlPassConfig As XmlNode = Nothing
         Dim xmlUser As XmlNode = Nothing
@@ -190,7 +189,6 @@ Public Class frmChgPsw
             txtNewPwd.Text = ""
             txtConfirmPwd.Text = ""
             ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True, "")
-        Finally
         End Try
     End Sub
 

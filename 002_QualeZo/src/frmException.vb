@@ -34,7 +34,7 @@ Partial Public Class frmException
         Me.Close()
     End Sub
 
-    Private Sub frmError_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmException_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         ' All three pictures share one spot at (368, 8), so the one brought to front is the
         ' icon shown. The name must match exactly, or the tool icon is used.
         If My.Application.Info.ProductName = "Site Report Navigator" Then
@@ -55,8 +55,6 @@ Partial Public Class frmException
 
     Private Sub txtSource_DoubleClick(sender As Object, e As EventArgs) Handles txtSource.DoubleClick
         Dim xFileName As String = ""
-
-        xFileName = txtSource.Text
 
         If String.IsNullOrEmpty(txtSource.Text) = False Then
             xFileName = txtSource.Text

@@ -21,9 +21,9 @@ Partial Class frmLogin
 	Private components As System.ComponentModel.IContainer
     Public WithEvents cmdCancel As System.Windows.Forms.Button
     Public WithEvents txtPassword As System.Windows.Forms.TextBox
-    Public WithEvents txtLoginIP As System.Windows.Forms.ComboBox
+    Public WithEvents cboLoginIP As System.Windows.Forms.ComboBox
     Public WithEvents txtUserName As System.Windows.Forms.TextBox
-    Public WithEvents lbl1 As System.Windows.Forms.Label
+    Public WithEvents lblSiteIP As System.Windows.Forms.Label
     Public WithEvents imgGears As System.Windows.Forms.PictureBox
 	'NOTE: The following procedure is required by the Windows Form Designer
 	'It can be modified using the Windows Form Designer.
@@ -34,13 +34,13 @@ Partial Class frmLogin
         Me.cmdLogin = New System.Windows.Forms.Button()
         Me.cmdCancel = New System.Windows.Forms.Button()
         Me.txtPassword = New System.Windows.Forms.TextBox()
-        Me.txtLoginIP = New System.Windows.Forms.ComboBox()
+        Me.cboLoginIP = New System.Windows.Forms.ComboBox()
         Me.txtUserName = New System.Windows.Forms.TextBox()
-        Me.lbl1 = New System.Windows.Forms.Label()
+        Me.lblSiteIP = New System.Windows.Forms.Label()
         Me.lblLoginResult = New System.Windows.Forms.Label()
-        Me.pb1 = New System.Windows.Forms.PictureBox()
+        Me.picLogo = New System.Windows.Forms.PictureBox()
         Me.imgGears = New System.Windows.Forms.PictureBox()
-        CType(Me.pb1, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.picLogo, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.imgGears, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
@@ -93,17 +93,17 @@ Partial Class frmLogin
         Me.txtPassword.TabIndex = 4
         Me.txtPassword.Text = "Enter your password"
         '
-        'txtLoginIP
+        'cboLoginIP
         '
-        Me.txtLoginIP.BackColor = System.Drawing.SystemColors.Window
-        Me.txtLoginIP.Cursor = System.Windows.Forms.Cursors.Default
-        Me.txtLoginIP.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtLoginIP.ForeColor = System.Drawing.SystemColors.WindowText
-        Me.txtLoginIP.Location = New System.Drawing.Point(11, 72)
-        Me.txtLoginIP.Name = "txtLoginIP"
-        Me.txtLoginIP.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.txtLoginIP.Size = New System.Drawing.Size(347, 22)
-        Me.txtLoginIP.TabIndex = 0
+        Me.cboLoginIP.BackColor = System.Drawing.SystemColors.Window
+        Me.cboLoginIP.Cursor = System.Windows.Forms.Cursors.Default
+        Me.cboLoginIP.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.cboLoginIP.ForeColor = System.Drawing.SystemColors.WindowText
+        Me.cboLoginIP.Location = New System.Drawing.Point(11, 72)
+        Me.cboLoginIP.Name = "cboLoginIP"
+        Me.cboLoginIP.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.cboLoginIP.Size = New System.Drawing.Size(347, 22)
+        Me.cboLoginIP.TabIndex = 0
         '
         'txtUserName
         '
@@ -122,18 +122,18 @@ Partial Class frmLogin
         Me.txtUserName.TabIndex = 2
         Me.txtUserName.Text = "Enter your username"
         '
-        'lbl1
+        'lblSiteIP
         '
-        Me.lbl1.BackColor = System.Drawing.Color.Transparent
-        Me.lbl1.Cursor = System.Windows.Forms.Cursors.Default
-        Me.lbl1.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.lbl1.ForeColor = System.Drawing.SystemColors.ControlText
-        Me.lbl1.Location = New System.Drawing.Point(8, 56)
-        Me.lbl1.Name = "lbl1"
-        Me.lbl1.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me.lbl1.Size = New System.Drawing.Size(73, 17)
-        Me.lbl1.TabIndex = 7
-        Me.lbl1.Text = "Site IP:"
+        Me.lblSiteIP.BackColor = System.Drawing.Color.Transparent
+        Me.lblSiteIP.Cursor = System.Windows.Forms.Cursors.Default
+        Me.lblSiteIP.Font = New System.Drawing.Font("Arial", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblSiteIP.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblSiteIP.Location = New System.Drawing.Point(8, 56)
+        Me.lblSiteIP.Name = "lblSiteIP"
+        Me.lblSiteIP.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me.lblSiteIP.Size = New System.Drawing.Size(73, 17)
+        Me.lblSiteIP.TabIndex = 7
+        Me.lblSiteIP.Text = "Site IP:"
         '
         'lblLoginResult
         '
@@ -149,17 +149,17 @@ Partial Class frmLogin
         Me.lblLoginResult.TabIndex = 7
         Me.lblLoginResult.Text = "Select Site and Enter Your Credentials:"
         '
-        'pb1
+        'picLogo
         '
-        Me.pb1.BackgroundImage = Global.QualeZo.My.Resources.Resources.ixdara_logo_primary_pos_2color_highres_cropped
-        Me.pb1.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
-        Me.pb1.Image = Global.QualeZo.My.Resources.Resources.Ixdara_logotype_black_rgb
-        Me.pb1.Location = New System.Drawing.Point(61, 182)
-        Me.pb1.Name = "pb1"
-        Me.pb1.Size = New System.Drawing.Size(215, 50)
-        Me.pb1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
-        Me.pb1.TabIndex = 10
-        Me.pb1.TabStop = False
+        Me.picLogo.BackgroundImage = Global.QualeZo.My.Resources.Resources.ixdara_logo_primary_pos_2color_highres_cropped
+        Me.picLogo.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Zoom
+        Me.picLogo.Image = Global.QualeZo.My.Resources.Resources.Ixdara_logotype_black_rgb
+        Me.picLogo.Location = New System.Drawing.Point(61, 182)
+        Me.picLogo.Name = "picLogo"
+        Me.picLogo.Size = New System.Drawing.Size(215, 50)
+        Me.picLogo.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
+        Me.picLogo.TabIndex = 10
+        Me.picLogo.TabStop = False
         '
         'imgGears
         '
@@ -181,14 +181,14 @@ Partial Class frmLogin
         Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.Stretch
         Me.CancelButton = Me.cmdCancel
         Me.ClientSize = New System.Drawing.Size(365, 235)
-        Me.Controls.Add(Me.pb1)
+        Me.Controls.Add(Me.picLogo)
         Me.Controls.Add(Me.cmdLogin)
         Me.Controls.Add(Me.cmdCancel)
         Me.Controls.Add(Me.txtPassword)
-        Me.Controls.Add(Me.txtLoginIP)
+        Me.Controls.Add(Me.cboLoginIP)
         Me.Controls.Add(Me.txtUserName)
         Me.Controls.Add(Me.lblLoginResult)
-        Me.Controls.Add(Me.lbl1)
+        Me.Controls.Add(Me.lblSiteIP)
         Me.Controls.Add(Me.imgGears)
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Font = New System.Drawing.Font("Arial", 8.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
@@ -202,14 +202,14 @@ Partial Class frmLogin
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Tag = "Login"
         Me.Text = "Login"
-        CType(Me.pb1, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.picLogo, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.imgGears, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
     End Sub
     Friend WithEvents cmdLogin As Button
-    Friend WithEvents pb1 As PictureBox
+    Friend WithEvents picLogo As PictureBox
     Public WithEvents lblLoginResult As Label
 #End Region
 End Class

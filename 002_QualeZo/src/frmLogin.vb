@@ -39,7 +39,7 @@ Public Class frmLogin
             For i = 0 To intValueNameCount - 1
                 ' Read the value from disk.
                 objReg.ValueKey = strValueNames(i)
-                txtLoginIP.Items.Add(objReg.KeyStringValue)
+                cboLoginIP.Items.Add(objReg.KeyStringValue)
             Next
 
             'Get last ip and user ID from registry and fill in on screen
@@ -55,15 +55,14 @@ Public Class frmLogin
             ' Emptied so that PasswordLeave below puts the gray placeholder in.
             txtPassword.Text = ""
             strPrevLoginIP = objReg.KeyStringValue
-            txtLoginIP.Text = strPrevLoginIP
+            cboLoginIP.Text = strPrevLoginIP
 
             ' A stored user of "Unknown" clears both the user and the site. An empty user stays
             ' read-only and gets the placeholder from UserNameLeave.
             If txtUserName.Text = "Unknown" Then
                 txtUserName.Text = ""
-                txtLoginIP.Text = ""
-            ElseIf txtUserName.Text = "" Then
-            Else
+                cboLoginIP.Text = ""
+            ElseIf txtUserName.Text <> "" Then
                 txtUserName.ReadOnly = False
                 txtUserName.ForeColor = Color.Black
                 txtUserName.Font = New System.Drawing.Font("Arial", 8, FontStyle.Regular)
@@ -72,7 +71,7 @@ Public Class frmLogin
             UserNameLeave()
             PasswordLeave()
 
-            txtLoginIP.Focus()
+            cboLoginIP.Focus()
 
         Catch ex As Exception
             ProcessException(ex, Me.GetType().Name, System.Reflection.MethodBase.GetCurrentMethod().Name, True, "")
@@ -100,17 +99,17 @@ Public Class frmLogin
             Cursor = Cursors.WaitCursor
 
             'see if IP is already in the list
-            For i = 0 To txtLoginIP.Items.Count - 1
+            For i = 0 To cboLoginIP.Items.Count - 1
                 ' Exact, case-sensitive comparison. A site typed with different case or extra
                 ' spaces is saved as a new entry.
-                If txtLoginIP.Items(i).ToString = txtLoginIP.Text Then
+                If cboLoginIP.Items(i).ToString = cboLoginIP.Text Then
                     blnIPInList = True
                 End If
             Next
 
             If blnIPInList = False Then
                 'add it to the list
-                txtLoginIP.Items.Add(txtLoginIP.Text)
+                cboLoginIP.Items.Add(cboLoginIP.Text)
 
                 'write out the list to the registry
                 objRegistry.SectionKey = gstrCommonKey & "\IPList"
@@ -120,16 +119,16 @@ Public Class frmLogin
                 objRegistry.CreateSectionKey()
 
                 intIPFieldsWritten = 0
-                For i = 0 To txtLoginIP.Items.Count - 1
-                    If txtLoginIP.Items(i) IsNot Nothing AndAlso Not String.IsNullOrEmpty(txtLoginIP.Items(i).ToString) Then
+                For i = 0 To cboLoginIP.Items.Count - 1
+                    If cboLoginIP.Items(i) IsNot Nothing AndAlso Not String.IsNullOrEmpty(cboLoginIP.Items(i).ToString) Then
                         objRegistry.ValueKey = "IP" & intIPFieldsWritten.ToString
-                        objRegistry.KeyStringValue = txtLoginIP.Items(i).ToString
+                        objRegistry.KeyStringValue = cboLoginIP.Items(i).ToString
                         intIPFieldsWritten += 1
                     End If
                 Next
             End If
 
-            lblLoginResult.Text = "Logging in to " & txtLoginIP.Text & " as user " & txtUserName.Text
+            lblLoginResult.Text = "Logging in to " & cboLoginIP.Text & " as user " & txtUserName.Text
 
             Login()
             ' Also False when Login stopped early for a blank site, user or password.
@@ -137,7 +136,6 @@ Public Class frmLogin
                 gstrHostAddress = gHttpConn.SiteIP
                 gstrUserName = gHttpConn.User
                 gstrCookie = gHttpConn.Cookie
-                gstrUserName = gHttpConn.User
                 gstrSite = GetSite(gCredential)
                 gstrSiteFolderName = gstrCachePath & MakeCorrectFileName(gstrSite, False)
                 gstrStatus = "Connected"
@@ -153,7 +151,7 @@ Public Class frmLogin
                 objRegistry.ValueKey = "Username"
                 objRegistry.KeyStringValue = txtUserName.Text
                 objRegistry.ValueKey = "LastIP"
-                objRegistry.KeyStringValue = txtLoginIP.Text
+                objRegistry.KeyStringValue = cboLoginIP.Text
 
                 'close the form with an OK result
                 Me.DialogResult = System.Windows.Forms.DialogResult.OK
@@ -198,10 +196,10 @@ Public Class frmLogin
             gblnLoggedIn = False
 
             ' A blank site does nothing and gblnLoggedIn stays False.
-            If txtLoginIP.Text.Trim <> "" Then
+            If cboLoginIP.Text.Trim <> "" Then
 
                 gHttpConn.CGIApplication = gHttpConn.CGIDefault
-                gHttpConn.SiteIP = txtLoginIP.Text
+                gHttpConn.SiteIP = cboLoginIP.Text
 
                 If txtUserName.Text = "" OrElse txtUserName.Text = "Enter your username" Then
                     DisplayMessage("Username required", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, Nothing)
@@ -236,7 +234,6 @@ Public Class frmLogin
 
                     gstrUserName = gHttpConn.User
                     gstrHostAddress = gHttpConn.SiteIP
-                    gstrUserName = gHttpConn.User
                     gstrCookie = gHttpConn.Cookie
 
                     ' Set before the expiry check. The expiry paths below may reset it to False.
@@ -334,10 +331,10 @@ Public Class frmLogin
         End Try
     End Sub
 
-    Private Sub txtLoginIP_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtLoginIP.TextChanged
+    Private Sub txtLoginIP_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboLoginIP.TextChanged
 
         ' This only enables the controls. Clearing the site again does not disable them.
-        If txtLoginIP.Text.Length > 0 Then
+        If cboLoginIP.Text.Length > 0 Then
             txtUserName.Enabled = True
             txtPassword.Enabled = True
             cmdLogin.Enabled = True

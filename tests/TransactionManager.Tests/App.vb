@@ -101,7 +101,7 @@ Public Module App
     Public Sub SubmitLogOn(ByVal strUser As String, ByVal strPassword As String)
         Dim login As frmLogin = WaitForForm(Of frmLogin)()
         Invoke(Sub()
-                   login.txtLoginIP.Text = SiteAddress
+                   login.cboLoginIP.Text = SiteAddress
                    login.txtUserName.Text = strUser
                    login.txtPassword.Text = strPassword
                End Sub)

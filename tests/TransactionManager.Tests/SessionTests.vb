@@ -49,7 +49,7 @@ Public Class SessionTests
             Post(Sub() gfrmMain.mnuLogIn.PerformClick())
             login = WaitForForm(Of frmLogin)()
             Invoke(Sub()
-                       login.txtLoginIP.Text = App.SiteAddress
+                       login.cboLoginIP.Text = App.SiteAddress
                        If strTyped <> "" Then login.txtUserName.Text = strTyped
                    End Sub)
             Post(Sub() login.cmdLogin.PerformClick())
