@@ -331,7 +331,7 @@ Public Class frmLogin
         End Try
     End Sub
 
-    Private Sub txtLoginIP_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboLoginIP.TextChanged
+    Private Sub cboLoginIP_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cboLoginIP.TextChanged
 
         ' This only enables the controls. Clearing the site again does not disable them.
         If cboLoginIP.Text.Length > 0 Then
