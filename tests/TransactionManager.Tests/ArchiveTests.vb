@@ -5,8 +5,8 @@ Imports TransactionManager
 Imports QualeZo
 
 ''' <summary>
-''' Job 7 (Tools > Archive New / Archive All, the forced archive after log on), job 18 (Archive
-''' and Options from the Transaction Manager window) and the rules they rest on.
+''' Archiving (Tools > Archive New / Archive All, the forced archive after log on), Archive and
+''' Options from the Transaction Manager window, and the rules they rest on.
 ''' </summary>
 Public Class ArchiveTests
 

@@ -3,7 +3,7 @@ Imports System.Xml
 Imports QualeZo
 
 ''' <summary>
-''' The QualeZo calls no window of the program reaches (jobs 30-33), on the program's own session.
+''' The QualeZo calls no window of the program reaches, on the program's own session.
 ''' </summary>
 Public Class QualeZoLibraryTests
 

@@ -5,7 +5,7 @@ Imports TransactionManager
 Imports QualeZo
 
 ''' <summary>
-''' The main window's session jobs (log on, expired password, log off, background colour, Options,
+''' The main window's session features (log on, expired password, log off, background colour, Options,
 ''' About, Documentation, Exit, errors) and the rules they rest on. Each test leaves the program
 ''' logged off with the Log On dialog open, as it starts.
 ''' </summary>

@@ -6,7 +6,7 @@ Imports TransactionManager
 Imports QualeZo
 
 ''' <summary>
-''' Jobs 12 to 18: the Transaction Manager window (Tools > Transaction Manager) against the site
+''' The Transaction Manager window (Tools > Transaction Manager) against the site
 ''' controller stand-in's TLogs.
 ''' </summary>
 Public Class TransMgrTests
