@@ -34,7 +34,6 @@ Friend Class frmTransMgr
 
     Private Sub frmTransMgr_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim i As Integer = 0
-        Dim request As String = ""
         Dim strResponse As String = ""
         Dim doc As New System.Xml.XmlDocument
         Dim nodelist As System.Xml.XmlNodeList = Nothing
@@ -47,8 +46,7 @@ Friend Class frmTransMgr
             ' Each entry in the period list is read by position: child 0 carries the "sysid"
             ' attribute, child 1 is the file name and child 2 is the title. An entry with fewer
             ' than three children throws here.
-            request = "vperiodlist"
-            strResponse = ServerConnect(request, "", "")
+            strResponse = ServerConnect("vperiodlist", "", "")
             If Not String.IsNullOrEmpty(strResponse) Then
                 doc.LoadXml(strResponse)
                 nodelist = doc.DocumentElement.SelectNodes("*")
